@@ -1,0 +1,32 @@
+Imports System.Data.SqlClient
+Imports Utilidades
+Imports UtilidadesNet.Extensiones.FormsExtensions
+Imports EnvioMensajes
+Partial Public Class frmNuevaReserva
+    Inherits System.Windows.Forms.Form
+
+    Private Sub Button79_Click(sender As Object, e As EventArgs) Handles Button79.Click
+        Dim horaCompleta As String = lblFecha.Text & " " & txtHoraReserva.Text
+        ' Parsing follows the current culture and throws FormatException when the date label and
+        ' time text do not form a valid date.
+        Dim horaFinal As DateTime = DateTime.Parse(horaCompleta)
+        horaFinal = horaFinal.AddMinutes(15)
+        ' hora keeps the full date, so 23:50 plus 15 becomes 00:05 of the next day while lblFecha
+        ' is left unchanged.
+        hora = horaFinal
+        txtHoraReserva.Text = hora.ToString("HH:mm")
+    End Sub
+
+    Private Sub Button78_Click(sender As Object, e As EventArgs) Handles Button78.Click
+        Dim horaCompleta As String = lblFecha.Text & " " & txtHoraReserva.Text
+        Dim horaFinal As DateTime = DateTime.Parse(horaCompleta)
+        horaFinal = horaFinal.AddMinutes(-15)
+        hora = horaFinal
+        txtHoraReserva.Text = hora.ToString("HH:mm")
+    End Sub
+
+    Private Sub lblFecha_Click(sender As Object, e As EventArgs) Handles lblFecha.Click
+
+    End Sub
+
+End Class

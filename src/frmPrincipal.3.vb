@@ -1,0 +1,311 @@
+Imports System.IO
+Imports Listados_Principal
+Imports System.Data.OleDb
+Imports EnvioMensajes
+Imports UtilidadesNet
+Partial Public Class frmPrincipal
+    Inherits System.Windows.Forms.Form
+
+    Private bd As ConexionNet
+    Private bdExterna As ConexionNet
+    Private fecha As Date
+    Private diaSeleccionado As Date
+    Private nombre_restaurante As String
+    Private nombre_restaurante_salon As String
+    Private nombre_reserva As String
+    Private buscar_bloque_enviar_mobile As String
+    Private hora_reserva As String
+    Private comentarios_reserva As String
+    Private telefono_reserva As String
+    Private notas As String
+    Private meses As String
+    Private dias As String
+    Private IdCliente As Long
+    Private email As String
+    Private mensaje_correo_mobile As String
+    Private mensaje_correo_mobile_final As String
+    Private IdEstadoReserva As Long
+    Private numReserva As Long
+    Private formatoFecha As String
+
+    Private MiConexion As OleDbConnection
+
+    'ListadoExterno
+    Private MiConexionExterna As OleDbConnection
+    Private redimensionarLista As RedimensionarNet
+    Private coleorearlistadoExterno As ColorearNet
+
+    Private NOMBRE_RESTAURANTE_RESERVA As String
+    Private vTipoListaAgenda As String
+    Private NOMBRE_LISTA_RESERVA As String
+    Private NOMBRE_LISTA_ARCHIVO_RESERVA As String
+
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents btnAmPm As Button
+    Friend WithEvents cmdListadosReserva As Button
+    Friend WithEvents frListaReservas As Panel
+    Friend WithEvents gridCitas As DataGridView
+    Friend WithEvents cmdVerLista As Button
+    Friend WithEvents cmdPlantilla As Button
+
+
+    Private Sub btnReenviar_Click(sender As Object, e As EventArgs) Handles btnReenviar.Click
+
+        ' Or evaluates both sides, so TieneCorreoCliente always runs and may set IdCliente, which
+        ' the chat branch below passes on.
+        If TieneTelefono(lbl_telefono.Text) = True Or TieneCorreoCliente(email) = True Then
+
+            ' The message builders read nombre_restaurante_salon, nombre_reserva and
+            ' buscar_bloque_enviar_mobile, so these must be loaded from opciones_usuario first.
+            RellenarVariables()
+
+            If btnConfirmacionReserva.Valor = True And tieneCorreo() = True Then
+                Dim correo As New ServicioCorreos.EnviarCorreo(bd, nombre_restaurante, nombre_restaurante_salon & " - " & fecha.ToShortDateString, generarMensajeCorreo(), email, Nothing, "Su Reserva", "Reserva")
+
+                IdEstadoReserva = correo.EnviarSendGrid()
+                bd.Update_BD_Local("R_reserva", "confirmacion_correo", "", False, "id=" & numReserva, False, "", "", "", -1)
+
+            End If
+
+            If btnWhatsapp.Valor = True Then
+                ' CInt throws OverflowException if IdCliente exceeds the Integer range.
+                Dim frElegirMensaje As New EnvioMensajes.frmMensaje(MiConexion, NOMBRE_RESTAURANTE_RESERVA, vTipoListaAgenda, redimensionarLista, NOMBRE_LISTA_RESERVA, CInt(IdCliente), montarMensajeConfirmacion(), lbl_telefono.Text)
+                Dim retorno As DialogResult = frElegirMensaje.ShowDialog
+                ' ShowDialog blocks, so the flag is written only after the dialog closes, whatever
+                ' DialogResult it returns.
+                Dim retorno1 As Integer = bd.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & numReserva, False, "", "", "", -1)
+
+            End If
+
+            fr_lupa.Visible = False
+
+            deshabilitarHabilatarBotones(True)
+        Else
+            If btnWhatsapp.Valor = True Then
+
+                RellenarVariables()
+                ' When neither phone nor address was found, -1 is passed as the client id.
+                Dim frElegirMensaje As New EnvioMensajes.frmMensaje(MiConexion, NOMBRE_RESTAURANTE_RESERVA, vTipoListaAgenda, redimensionarLista, NOMBRE_LISTA_RESERVA, -1, montarMensajeConfirmacion(), lbl_telefono.Text)
+                Dim retorno As DialogResult = frElegirMensaje.ShowDialog
+                Dim retorno1 As Integer = bd.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & numReserva, False, "", "", "", -1)
+
+            Else
+                MsgBox("No se ha encontrado Teléfono o Correo perteneciente al cliente.")
+            End If
+        End If
+
+    End Sub
+
+    Private Function TieneCorreoCliente(correo As String) As Boolean
+
+        ' Anything shorter than 5 characters counts as no address, and no query is made.
+        If correo.Length < 5 Then Return False
+
+        Dim bandera As Boolean = False
+        Dim sql As String
+        Dim mydtr As DataTableReader
+
+        ' Single quotes are doubled so the address stays inside the SQL string literal.
+        sql = "SELECT * " &
+              "FROM clientes_lista_negra_correo " &
+              "WHERE correo = '" & correo.Replace("'", "''") & "';"
+
+        mydtr = bd.ConsultaBD_DataTableReader(sql)
+
+        ' Only the first matching row is read; true means the address was found in
+        ' clientes_lista_negra_correo.
+        If mydtr.Read Then
+
+            ' IIf evaluates both branches; a null idCliente yields -1.
+            IdCliente = IIf(IsDBNull(mydtr("idCliente")), -1, mydtr("idCliente"))
+
+            bandera = True
+
+        End If
+
+        mydtr.Close()
+
+        If correo.Length < 5 Then bandera = False
+
+        Return bandera
+
+    End Function
+
+    Private Function montarMensajeConfirmacion() As String
+
+        Dim mensaje As String = ""
+
+        mensaje = nombre_restaurante_salon & ", le confirma su reserva a nombre de " & lbl_nombre.Text & ", el día " & fecha.ToShortDateString & ", a las " & lbl_hora.Text & ", para " & buscar_bloque_enviar_mobile & " comensales, pudiendo ser hasta " & nombre_reserva
+
+        Return mensaje
+
+    End Function
+
+    Private Sub RellenarVariables()
+
+        ' Every row overwrites the fields, so the last row wins; with no rows, the fields keep
+        ' their previous values.
+        Dim mydtr As DataTableReader = bd.ConsultaBD_DataTableReader("SELECT * FROM opciones_usuario;")
+
+        While mydtr.Read
+
+            nombre_restaurante_salon = IIf(IsDBNull(mydtr("nombre_comercial")), "", mydtr("nombre_comercial"))
+            nombre_reserva = IIf(IsDBNull(mydtr("nombre_reserva")), "", mydtr("nombre_reserva"))
+            telefono_reserva = IIf(IsDBNull(mydtr("telefono_reserva")), "", mydtr("telefono_reserva"))
+            notas = IIf(IsDBNull(mydtr("notas")), "", mydtr("notas"))
+            hora_reserva = IIf(IsDBNull(mydtr("hora_reserva")), "", mydtr("hora_reserva"))
+            comentarios_reserva = IIf(IsDBNull(mydtr("comentarios_reserva")), "", mydtr("comentarios_reserva"))
+            buscar_bloque_enviar_mobile = IIf(IsDBNull(mydtr("mensaje_movil_bloqueo")), "", mydtr("mensaje_movil_bloqueo"))
+            meses = IIf(IsDBNull(mydtr("meses")), "", mydtr("meses"))
+            dias = IIf(IsDBNull(mydtr("dias")), "", mydtr("dias"))
+        End While
+
+        mydtr.Close()
+
+    End Sub
+
+    Private Function generarMensajeCorreo() As String
+
+        CargarPlantillaCorreo()
+
+        Dim Msg As String = ""
+
+        ' The template wrap is used only when both header and footer are non-empty; otherwise a
+        ' plain body is sent, with the salon name in the heading.
+        If mensaje_correo_mobile_final.Length > 0 And mensaje_correo_mobile.Length > 0 Then
+
+            Msg = "<h3>" & buscar_bloque_enviar_mobile & "</h3>" & "<br>" & " Estimado/a " & nombre_reserva & " le confirmamos la reserva, indicada más abajo. " &
+                  "<br><br> La reserva queda registrada a nombre de " & lbl_nombre.Text & " para el día " & fecha.ToShortDateString & "  a las " & lbl_hora.Text & ", para " & lbl_comensales.Text & " comensales. <br><br> Reciba un cordial saludo.<br><br>"
+
+            ' The result is header, then body, then footer. The body ends with extra line breaks
+            ' so it stays apart from the footer.
+            Msg = mensaje_correo_mobile & Msg & mensaje_correo_mobile_final
+
+        Else
+
+            Msg = "<h3>" & nombre_restaurante_salon & " - " & buscar_bloque_enviar_mobile & "</h3>" & "<br>" & " Estimado/a " & nombre_reserva & " le confirmamos la reserva, indicada más abajo. " &
+                  "<br><br> La reserva queda registrada a nombre de " & lbl_nombre.Text & " para el día " & fecha.ToShortDateString & "  a las " & lbl_hora.Text & ", para " & lbl_comensales.Text & " comensales. <br><br> Reciba un cordial saludo."
+
+        End If
+
+        Return Msg
+
+
+    End Function
+
+    Private Sub CargarPlantillaCorreo()
+
+        Dim sql As String = "SELECT * FROM opciones_correo;"
+        Dim mydtr As DataTableReader = bd.ConsultaBD_DataTableReader(sql)
+
+        ' Only the first row of opciones_correo is used.
+        If mydtr.Read Then
+
+            Dim carpeta As String = "Plantillas"
+
+            ' Both files must exist under StartupPath\Plantillas and tipo_plantilla must be 4.
+            ' Otherwise the template fields keep whatever they held before.
+            If File.Exists(Application.StartupPath & "\" & carpeta & "\cabecera.html") And File.Exists(Application.StartupPath & "\" & carpeta & "\pie.html") Then
+                If mydtr("tipo_plantilla") = 4 Then
+                    Dim ruta As String = Application.StartupPath & "\" & carpeta & "\cabecera.html"
+                    mensaje_correo_mobile = File.ReadAllText(ruta)
+                    ruta = Application.StartupPath & "\" & carpeta & "\pie.html"
+                    mensaje_correo_mobile_final = File.ReadAllText(ruta)
+                End If
+            End If
+        End If
+
+        mydtr.Close()
+
+    End Sub
+
+    Private Sub cmdListadosReserva_Click(sender As Object, e As EventArgs) Handles cmdListadosReserva.Click
+
+        ' The external connection is opened only when closed and is left open for later clicks.
+        If MiConexionExterna.State = ConnectionState.Closed Then MiConexionExterna.Open()
+
+        bdExterna = New ConexionNet(MiConexionExterna)
+
+        Principal.CrearListadoReservasExterno(bd, bdExterna, redimensionarLista, coleorearlistadoExterno, NOMBRE_LISTA_RESERVA, NOMBRE_LISTA_ARCHIVO_RESERVA, NOMBRE_RESTAURANTE_RESERVA, vTipoListaAgenda)
+
+    End Sub
+
+    Private Sub ListarListasReserva()
+
+        ' formatdatetime(...,4) returns the time in short form for the Horas column.
+        Dim sql As String = "SELECT CONCAT(clientes.apellidos, ', ', clientes.nombre) AS Nombre_C, R_Reserva.id_evento, R_Reserva.nombre_reserva, R_Reserva.comensales, Restaurantes.Nombre_Restaurante, R_Reserva.comentarios_reserva, " &
+                            "formatdatetime(r_reserva.hora_reserva,4) AS Horas, " &
+                            "R_reserva.notas, R_Reserva.telefono_reserva " &
+                            ", clientes.cliente AS ClienteReferenciado " &
+                            "FROM (R_reserva LEFT JOIN Restaurantes ON R_reserva.restaurante = Restaurantes.Servicio) LEFT JOIN clientes ON R_reserva.id_evento = clientes.cliente "
+
+        ' Nothing is added around the formatted date, so formatoFecha must produce the complete
+        ' date literal the provider expects.
+        sql = sql & "WHERE dia_reserva=" & Format(diaSeleccionado, formatoFecha) & " "
+        sql &= "ORDER BY hora_reserva, nombre_reserva "
+
+        Dim tabla As DataTable = bd.ConsultaBD_DataTable(sql)
+        tabla.TableName = "ListaReservas"
+
+        gridCitas.DataSource = tabla
+
+        Dim indice As Integer = 0
+
+        ' These names must match the SQL aliases exactly; Columns.Item fails on a missing name.
+        ' Display order runs from 0 upward in the listed order.
+        gridCitas.Columns.Item("id_evento").DisplayIndex = indice : indice = indice + 1
+        gridCitas.Columns.Item("nombre_reserva").DisplayIndex = indice : indice = indice + 1
+        gridCitas.Columns.Item("Horas").DisplayIndex = indice : indice = indice + 1
+        gridCitas.Columns.Item("comensales").DisplayIndex = indice : indice = indice + 1
+        gridCitas.Columns.Item("Nombre_Restaurante").DisplayIndex = indice : indice = indice + 1
+        gridCitas.Columns.Item("notas").DisplayIndex = indice : indice = indice + 1
+        gridCitas.Columns.Item("telefono_reserva").DisplayIndex = indice : indice = indice + 1
+        gridCitas.Columns.Item("comentarios_reserva").DisplayIndex = indice : indice = indice + 1
+        gridCitas.Columns.Item("Nombre_C").DisplayIndex = indice : indice = indice + 1
+        gridCitas.Columns.Item("ClienteReferenciado").DisplayIndex = indice
+
+
+        For Each columna As DataGridViewColumn In gridCitas.Columns
+            ' The Nombre_Restaurante header keeps its default alignment.
+            If columna.Index <> gridCitas.Columns.Item("Nombre_Restaurante").Index Then
+                columna.HeaderCell.Style.Alignment = DataGridViewContentAlignment.TopCenter
+            End If
+        Next
+
+    End Sub
+
+
+    Private Sub cmdVerLista_Click(sender As Object, e As EventArgs) Handles cmdVerLista.Click
+        lblFechaLista.Text = diaSeleccionado.ToShortDateString
+        ' The main controls stay hidden while the list is shown; Button6 restores them.
+        OcultarMostrarPaneles(False)
+
+        frListaReservas.Visible = True
+        ' The list panel takes gridDetalles' size and position so it covers that grid.
+        frListaReservas.Size = gridDetalles.Size
+        frListaReservas.Location = gridDetalles.Location
+
+
+        ListarListasReserva()
+    End Sub
+
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
+        OcultarMostrarPaneles(True)
+        frListaReservas.Visible = False
+    End Sub
+
+    Public Sub OcultarMostrarPaneles(mostrar As Boolean)
+
+        Label2.Visible = mostrar
+        cmdListadosReserva.Visible = mostrar
+        cmdVerLista.Visible = mostrar
+        bt_salir.Visible = mostrar
+        Label1.Visible = mostrar
+        btnAmPm.Visible = mostrar
+        cmdPlantilla.Visible = mostrar
+        lblFecha.Visible = mostrar
+
+    End Sub
+
+End Class

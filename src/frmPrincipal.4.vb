@@ -1,0 +1,341 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Data.OleDb
+Imports UtilidadesNet
+
+Partial Public Class frmPrincipal
+    Inherits System.Windows.Forms.Form
+
+    Dim conexion3 As ConexionNet
+    Dim fechaIni As Date
+    Dim fechaFin As Date
+    Dim usuario_global As String
+    Dim password_global As String
+    Dim IdReserva As Long
+    Dim email_global As String
+    Dim Activo As Long
+    Dim IdReservaMover As Long
+    Dim moviendo As Boolean
+    Dim pnlPendiente As Panel
+    Dim PunToca As Point
+    Dim pendiente As Double
+    Dim varianza As Double
+    Dim incremento As Integer
+    Dim conexion As OleDbConnection
+    Dim conexionLocal As OleDbConnection
+
+    Dim objRedimensionar As RedimensionarNet 'para obtener el tamaño en las propiedades de los controles al inicio y poder hacer los cambios de forma relativa en cuanto se cambie el tamaño del formulario de tal manera que siempre tenga la misma pinta
+    Dim objColorear As ColorearNet 'para colorear el formulario y las lineas horizontales
+    Dim disco_global As String
+    Dim proc_global As String
+    Dim origAncho As Double 'ancho al cargar el formulario, se tomará como relación (1 , 1) para hacer los cambios de tamaño
+    Dim origAlto As Double 'alto al cargar el formulario, se tomará como relación (1 , 1) para hacer los cambios de tamaño
+    Dim idioma_programa As String
+    Dim idiomas As IdiomasNet
+    Dim ColorLetra As Color
+    Public color_hijo As Color 'para guardar el color uilizado de fondo del formulario hijo
+    Public color_padre As Color 'para guardar el color uilizado de fondo del formulario padre
+    Private Shared m_Instance As frmPrincipal
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents tmrIdiomas As Timer
+    Friend WithEvents tmrEsperaBorrar As Timer
+
+    Private Sub gridCitas_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles gridCitas.CellClick
+        ' RowIndex -1 is the header row, so header clicks do nothing.
+        If e.RowIndex > -1 Then
+            If gridCitas.Columns("colMensaje").Index = e.ColumnIndex Then
+                Dim telefono As String = CStr(gridCitas.Rows(e.RowIndex).Cells("colTelefono").Value)
+                IdReservaMover = CLng(gridCitas.Rows(e.RowIndex).Cells("colIdReserva").Value)
+                CargarDatosEnLupa(CStr(IdReservaMover))
+                CargarDatosCorreo()
+                Dim frmMsg As New EnvioMensajes.frmMensaje(conexion, disco_global, proc_global, objRedimensionar, idioma_programa, CInt(IdReserva), ObtenerTextoMensaje(), telefono)
+                Dim resultado As DialogResult = frmMsg.ShowDialog()
+                ' The booking is marked as messaged whatever the dialog returned.
+                Dim filas As Integer = conexion3.Update_BD_Local("reservas", "mensaje_enviado = True", "", False, "IdReserva = " & CStr(IdReservaMover), False, "", "", "", -1L)
+            ElseIf gridCitas.Columns("colCorreo").Index = e.ColumnIndex Then
+                email_global = CStr(gridCitas.Rows(e.RowIndex).Cells("colEmail").Value)
+                IdReservaMover = CLng(gridCitas.Rows(e.RowIndex).Cells("colIdReserva").Value)
+                CargarDatosEnLupa(CStr(IdReservaMover))
+                ' A usable address sends straight away. Otherwise the user may pick one, and only
+                ' an OK result continues.
+                If EsEmailValido(email_global) Then
+                    CargarDatosCorreo()
+                    If tieneCorreo() Then
+                        Dim correo As New ServicioCorreos.EnviarCorreo(conexion3, usuario_global, password_global & " - " & fechaIni.ToShortDateString(), ObtenerCuerpoCorreo(), email_global, Nothing, "Remitente", "remitente@example.com")
+                        Activo = correo.EnviarSendGrid()
+                        ' The flag is written whatever value EnviarSendGrid returned.
+                        Dim filasCorreo As Integer = conexion3.Update_BD_Local("reservas", "correo_enviado = True", "", False, "IdReserva = " & CStr(IdReservaMover), False, "", "", "", -1L)
+                    End If
+                Else
+                    Dim frmBuscar As New frmBuscarEmail(conexion, disco_global, proc_global, idioma_programa)
+                    Dim resultadoBuscar As DialogResult = frmBuscar.ShowDialog()
+                    If resultadoBuscar = System.Windows.Forms.DialogResult.OK Then
+                        email_global = frmBuscar.Destinatario
+                        CargarDatosCorreo()
+                        If tieneCorreo() Then
+                            Dim correo2 As New ServicioCorreos.EnviarCorreo(conexion3, usuario_global, password_global & " - " & fechaIni.ToShortDateString(), ObtenerCuerpoCorreo(), email_global, Nothing, "Remitente", "remitente@example.com")
+                            Activo = correo2.EnviarSendGrid()
+                            conexion3.Update_BD_Local("reservas", "correo_enviado = True", "", False, "IdReserva = " & CStr(IdReservaMover), False, "", "", "", -1L)
+                        End If
+                    End If
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub gridDetalles_DoubleClick(sender As Object, e As EventArgs)
+        Dim fecha, encabezado As String
+        Dim columna As Integer
+        Dim fila As Integer = gridDetalles.CurrentCell.RowIndex
+        Dim col As Integer = gridDetalles.CurrentCell.ColumnIndex
+        ' The row header Tag carries the row's date. A row with an empty Tag opens nothing.
+        fecha = CStr(gridDetalles.Rows(fila).HeaderCell.Tag)
+        encabezado = gridDetalles.Columns(col).HeaderText
+        ' Column names must be numeric, or CInt throws.
+        columna = CInt(gridDetalles.Columns(col).Name)
+        If fecha <> "" Then
+            If gridDetalles.SelectedCells.Count > 0 Then
+                CargarDatosEnLupa(CStr(gridDetalles.Rows(fila).Cells(col).Tag))
+                If Not (fechaIni > Now) Then
+                    If Format(fecha, "yyyyMMdd") < Format(Now, "yyyyMMdd") Then
+                        ' This notice is informational only. The booking form still opens
+                        ' afterwards.
+                        Dim respuesta As MsgBoxResult = MsgBox("La fecha seleccionada ya ha pasado.", MsgBoxStyle.Information, "Aviso")
+                    End If
+                End If
+                Dim frmReserva As New frmNuevaReserva(conexion, disco_global, proc_global, idioma_programa, CDate(fecha), fechaIni, CStr(lbl_salon.Tag), encabezado, CStr(columna), IdReservaMover)
+                Dim resultado As DialogResult = frmReserva.ShowDialog()
+                ' Only an OK result hides the detail panel and reloads the bookings.
+                If resultado = System.Windows.Forms.DialogResult.OK Then
+                    fr_lupa.Visible = False
+                    deshabilitarHabilatarBotones(True)
+                    CargarReservas()
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub cmdPlantilla_Click(sender As Object, e As EventArgs)
+        Dim frmPlantilla As New ServicioCorreos.frmPlantillaReserva(conexion, Me.Width, CDbl(Me.Height), disco_global, proc_global)
+        Dim resultado As DialogResult = frmPlantilla.ShowDialog()
+    End Sub
+
+    Private Sub cmdDiaSiguiente_Click(sender As Object, e As EventArgs)
+        ' fechaFin is the day shown in the appointment list, and each click moves it by one day.
+        fechaFin = fechaFin.AddDays(1)
+        lblFechaLista.Text = fechaFin.ToShortDateString()
+        CargarListaCitas()
+    End Sub
+
+    Private Sub cmdDiaAnterior_Click(sender As Object, e As EventArgs)
+        fechaFin = fechaFin.AddDays(-1)
+        lblFechaLista.Text = fechaFin.ToShortDateString()
+        CargarListaCitas()
+    End Sub
+
+    Private Sub tmrMovimiento_Tick(sender As Object, e As EventArgs)
+        ' And binds tighter than Or, so this reads (moving right and past PunToca.X) or (moving
+        ' left and past it). Until then the panel travels along a straight line.
+        If incremento > 0 And pnlPendiente.Left > PunToca.X Or incremento < 0 And pnlPendiente.Left < PunToca.X Then
+            If moviendo Then
+                ' Each tick takes 4 px of width and 1 of height, and Top moves down 1, so the
+                ' bottom edge stays put while the panel shrinks.
+                pnlPendiente.Width = pnlPendiente.Width - 4
+                pnlPendiente.Height = pnlPendiente.Height - 1
+                pnlPendiente.Top = pnlPendiente.Top + 1
+                pnlPendiente.SendToBack()
+                ' Once either side reaches zero, the one-shot tmrEsperaBorrar takes over to hide
+                ' the delete button and reload.
+                If pnlPendiente.Height <= 0 Or pnlPendiente.Width <= 0 Then
+                    tmrMovimiento.Enabled = False
+                    moviendo = False
+                    tmrEsperaBorrar.Enabled = True
+                    pnlPendiente.Visible = False
+                End If
+            Else
+                tmrMovimiento.Enabled = False
+                moviendo = False
+            End If
+        Else
+            ' Top follows y = pendiente * x + varianza. For example, with pendiente 0.5, varianza
+            ' 10 and Left 100, Top becomes 60.
+            pnlPendiente.Left = pnlPendiente.Left + incremento
+            pnlPendiente.Top = CInt(pendiente * pnlPendiente.Left + varianza)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Runs once: it disables itself on the first tick.
+    ''' </summary>
+    Private Sub tmrEsperaBorrar_Tick(sender As Object, e As EventArgs)
+        cmdEliminar.Visible = False
+        tmrEsperaBorrar.Enabled = False
+        CargarReservas()
+        moviendo = False
+    End Sub
+
+    ''' <summary>
+    ''' Single instance per process: the first call builds the form, later calls only bring it to
+    ''' the front and ignore the arguments passed.
+    ''' </summary>
+    Public Shared ReadOnly Property Instance(conexion As OleDbConnection, disco As String, proc As String, idiomaTrad As String) As frmPrincipal
+        Get
+            If m_Instance Is Nothing Then
+                m_Instance = New frmPrincipal(conexion, disco, proc, idiomaTrad)
+            Else
+                m_Instance.Activate()
+            End If
+            Return m_Instance
+        End Get
+    End Property
+
+    Public Sub lanzarPrincipal()
+
+        CargarIdiomas()
+
+        ' Colouring goes first, then the current size is stored as the 1:1 reference for later
+        ' resizes.
+        objColorear.ColorearFormulario(Me)  'color del formulario y la línea horizontal
+        objRedimensionar.ObtenerDimensiones(CInt(origAncho), CInt(origAlto)) 'dimensiones originales del ancho y el alto
+        objRedimensionar.CambiarTamaño(Me, Me.Width, Me.Height, origAncho, origAlto) 'para que se redimensione con el tamaño
+        origAncho = Me.Width
+        origAlto = Me.Height
+
+        traducirFormulario()
+
+        ColorLetra = objColorear.Obtenercolorletra 'para tener el color de letra
+        ' colores
+        color_hijo = objColorear.ObtenercolorHijo 'para tener el color del fondo en los hijos
+        color_padre = objColorear.ObtenerColorPadre 'para tener el color de fondo en el padre
+
+    End Sub
+
+    Private Sub traducirFormulario()
+        ' Spanish is the form's own language, so it is not translated.
+        If idioma_programa <> "Español" Then
+            idiomas = New IdiomasNet
+            idiomas.TraducirFormulario(conexion, Me)
+        End If
+
+    End Sub
+
+    Sub AbroConexionInformes()
+        Dim stringSql As String
+        stringSql = PROVIDER_EXCEL & Application.StartupPath & "\DatosGestion.mdb"
+        conexionLocal = New OleDbConnection(stringSql)
+
+    End Sub
+
+    Private Sub EstablecerConexion()
+        Dim openFileDialog1 As New OpenFileDialog()
+        Dim stringSql As String
+
+        openFileDialog1.Title = "Selecciona la base de datos"
+        openFileDialog1.InitialDirectory = "c:\ "
+        openFileDialog1.Filter = "archivos mdb (*.mdb)|*.mdb|All files (*.*)|*.*"
+        ' Index 2 preselects "All files" rather than the .mdb filter.
+        openFileDialog1.FilterIndex = 2
+        openFileDialog1.RestoreDirectory = True
+
+        If openFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            Try
+                Dim nombre As String = openFileDialog1.FileName
+                If (nombre.Length > 0) Then
+                    stringSql = PROVIDER_EXCEL & nombre
+                    conexion = New OleDbConnection(stringSql)
+                    Try
+
+                        ' Errors while opening are caught here with no message, so conexion can
+                        ' stay closed.
+                        conexion.Open()
+                    Catch ex As Exception
+                    End Try
+
+                End If
+            Catch Ex2 As Exception
+                Dim dlg As System.Windows.Forms.DialogResult = MessageBox.Show("No se puede leer el archivo desde el disco: " & Ex2.Message)
+            End Try
+        Else
+        End If
+    End Sub
+
+    Public Function obtenerNombreBD() As String
+        Dim Nombre As String = ""
+
+        ' The result is the file name up to its first dot, in upper case. For example,
+        ' "citas.copia.mdb" gives "CITAS".
+        Nombre = Split(IO.Path.GetFileName(conexion.DataSource), ".")(0)
+
+        Return UCase(Nombre)
+    End Function
+
+    Public Sub ObtenerDisco_Procesador(ByRef disco As String, ByRef procesador As String)
+        disco = ""
+        procesador = ""
+        Dim stringSql As String = PROVIDER_EXCEL & Application.StartupPath & "\DatosGestion.mdb"
+        Dim conexion As New OleDbConnection(stringSql)
+        conexion.Open()
+        Dim objConexion As New ConexionNet(conexion)
+        Dim drDatos As DataTableReader = objConexion.ConsultaBD_DataTableReader("Select * from empresa;")
+        ' Only the first row of empresa is read. With no rows, both outputs stay empty.
+        If drDatos.Read Then
+            disco = drDatos("disco")
+            procesador = drDatos("procesador")
+        End If
+        conexion.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Records the size before the drag so ResizeEnd can compute the ratio.
+    ''' </summary>
+    Private Sub frmPrincipal_ResizeBegin(sender As Object, e As EventArgs) Handles Me.ResizeBegin
+        origAncho = Me.Width
+        origAlto = Me.Height
+    End Sub
+
+    ''' <summary>
+    ''' The form is first set back to its size from ResizeBegin, then CambiarTamaño scales every
+    ''' control from that size to the new one. For example, 800 to 1000 wide scales widths by 1.25.
+    ''' </summary>
+    Private Sub frmPrincipal_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
+        Dim anchoNuevo As Double = Me.Width
+        Dim altoNuevo As Double = Me.Height
+        Me.Width = CInt(origAncho)
+        Me.Height = CInt(origAlto)
+        objRedimensionar.CambiarTamaño(Me, origAncho, origAlto, anchoNuevo, altoNuevo, True)
+        ' The new size becomes the baseline, so the next resize is scaled relative to this one
+        ' rather than the load size.
+        origAncho = Me.Width
+        origAlto = Me.Height
+    End Sub
+
+    Private Sub frmPrincipal_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+    End Sub
+
+    ''' <summary>
+    ''' One-shot timer: it stops itself on the first tick.
+    ''' </summary>
+    Private Sub tmrIdiomas_Tick(sender As Object, e As EventArgs) Handles tmrIdiomas.Tick
+        tmrIdiomas.Enabled = False
+    End Sub
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+
+            ' Placed in Finally so the base form is disposed even if disposing the components
+            ' throws.
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+End Class
