@@ -43,4 +43,20 @@ Partial Class frmBuscarEmail
     Friend WithEvents Button15 As Button
     Friend WithEvents Button8 As Button
     Friend WithEvents Button16 As Button
+    Friend WithEvents Button2 As Button
+    Friend WithEvents Button5 As Button
+    Friend WithEvents Button6 As Button
+    Friend WithEvents Button7 As Button
+    Friend WithEvents Button17 As Button
+    Friend WithEvents Button18 As Button
+    Friend WithEvents Button19 As Button
+    Friend WithEvents Button20 As Button
+    Friend WithEvents Button21 As Button
+    Friend WithEvents Button22 As Button
+    Friend WithEvents Button34 As Button
+    Friend WithEvents Button35 As Button
+    Friend WithEvents Button36 As Button
+
+    Private Sub InitializeComponent()
+    End Sub
 End Class

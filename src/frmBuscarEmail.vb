@@ -40,6 +40,29 @@ Partial Public Class frmBuscarEmail
     Friend WithEvents Button76 As System.Windows.Forms.Button
     Friend WithEvents Button77 As System.Windows.Forms.Button
 
+    Private cnn As UtilidadesNet.ConexionNet
+    Private con_1 As System.Data.OleDb.OleDbConnection
+    Private empresa As String
+    Private remitente As String
+    Private codigoCliente As Long
+    Private gEmpresa As Long
+    ' The text box that the on-screen keys type into.
+    Private objTextoActivo As TextBox
+    Private fTexto As UtilidadesNet.Cadenas.ZonaHoraria
+    Private disco, proc, idioma As String
+
+    Public Sub New(conexion As System.Data.OleDb.OleDbConnection, disco As String, proc As String, idioma As String)
+        con_1 = conexion
+        Me.disco = disco
+        Me.proc = proc
+        Me.idioma = idioma
+        InitializeComponent()
+    End Sub
+
+    Private Function comprobarEmail(correo As String) As Boolean
+        Return frmPrincipal.EsEmailValido(correo)
+    End Function
+
     Public ReadOnly Property NombreEmp() As String
         Get
             Return empresa

@@ -32,7 +32,7 @@ Partial Public Class frmNuevaReserva
         ' never read.
         _chkCorreos = False
         Dim pr As Data.DataTableReader
-        pr = _BDLocal.ConsultaBD_DataTableReader(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9146))
+        pr = oConexion.ConsultaBD_DataTableReader(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9146))
 
         If pr.Read Then
             _chkCorreos = True
@@ -40,7 +40,7 @@ Partial Public Class frmNuevaReserva
         pr.Close()
 
         _chkSMS = False
-        pr = _BDLocal.ConsultaBD_DataTableReader(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9282))
+        pr = oConexion.ConsultaBD_DataTableReader(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9282))
 
         If pr.Read Then
             _chkSMS = True
@@ -57,22 +57,22 @@ Partial Public Class frmNuevaReserva
         ' the column is null.
         _plantillaSMSSinCorreo = Me.ObtenerPlantillaSMSSinCorreo
         ' A reservation number above zero means this form edits an existing reservation.
-        If _NumReserva > 0 Then
-            CargarDatosEnLupa(_NumReserva)
+        If codigoReserva > 0 Then
+            CargarDatosEnLupa(codigoReserva)
         End If
     End Sub
 
     Public Sub CargarDatosEnLupa(ByVal numreserva As String)
 
         Dim tabla As String = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9397)
-        If _BDLocal IsNot Nothing Then
-            If LCase(_BDLocal._conexion.ConnectionString).Contains(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9418)) Or LCase(_BDLocal._conexion.ConnectionString).Contains(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9427)) Then tabla = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9440)
+        If oConexion IsNot Nothing Then
+            If LCase(oConexion._conexion.ConnectionString).Contains(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9418)) Or LCase(oConexion._conexion.ConnectionString).Contains(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9427)) Then tabla = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9440)
         End If
         ' Val reads only the leading number and CLng rounds it. For example, "12abc" gives 12,
         ' "abc" gives 0 and "2.5" gives 2, so only an integer is added to the query.
         Dim consultasql As String = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9457) + CStr(CLng(Val(numreserva)))
         Dim rs As Data.DataTableReader
-        rs = _BDLocal.ConsultaBD_DataTableReader(consultasql)
+        rs = oConexion.ConsultaBD_DataTableReader(consultasql)
         ' If no row matches, the boxes keep whatever they already hold.
         If rs.Read Then
             txtNombre.Text = rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(7991))
@@ -81,7 +81,7 @@ Partial Public Class frmNuevaReserva
             txtHoraReserva.Text = Format(rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9559)), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9135))
             ' Null columns become 0 or "". IIf evaluates both branches, so the column is read
             ' either way.
-            _idcliente = IIf(IsDBNull(rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9568))), 0, rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9568)))
+            idCliente = IIf(IsDBNull(rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9568))), 0, rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9568)))
             _idreserva = IIf(IsDBNull(rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9591))), 0, rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9591)))
             Dim Correo As String = IIf(IsDBNull(rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(6786))), "", rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(6786)))
             txtCorreo.Text = Correo
@@ -93,7 +93,7 @@ Partial Public Class frmNuevaReserva
         Dim plantillaSMSSinCorreo As String = ""
         Dim consultasql As String = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(7261)
         Dim rs As Data.DataTableReader
-        rs = _BDLocal.ConsultaBD_DataTableReader(consultasql)
+        rs = oConexion.ConsultaBD_DataTableReader(consultasql)
         If rs.Read Then
             plantillaSMSSinCorreo = IIf(IsDBNull(rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(6786))), "", rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(6786)))
         End If
@@ -108,11 +108,11 @@ Partial Public Class frmNuevaReserva
         Dim TeclaPulsada As Button = tecla
         ' This key is ignored and types nothing.
         If TeclaPulsada.Text = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(989) Then Exit Sub
-        If _Teclado IsNot Nothing Then
+        If txtControl IsNot Nothing Then
             ' When the whole text is selected, as it is after focus, the first key replaces the
             ' contents. The caret is then forced to the end, so keys always append.
-            If _Teclado.SelectionLength = _Teclado.Text.Length Then _Teclado.Text = ""
-            _Teclado.SelectionStart = _Teclado.Text.Length
+            If txtControl.SelectionLength = txtControl.Text.Length Then txtControl.Text = ""
+            txtControl.SelectionStart = txtControl.Text.Length
 
             ' Tags longer than one character are named keys. One maps to backspace (8) and one to
             ' space (32).
@@ -127,7 +127,7 @@ Partial Public Class frmNuevaReserva
             Else
                 Dim tecla_aux As Char = TeclaPulsada.Tag
                 ' Keys aimed at this one box pass through textoSoloNumeros before being typed.
-                Select Case _Teclado.Name
+                Select Case txtControl.Name
                     Case A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(7338)
                         tecla_aux = ZonaHoraria.textoSoloNumeros(TeclaPulsada.Tag)
                 End Select
@@ -139,14 +139,14 @@ Partial Public Class frmNuevaReserva
             ' reset afterwards so later errors still surface.
             On Error Resume Next
             ' Read-only boxes accept no keypad input.
-            If _Teclado.ReadOnly = False Then
+            If txtControl.ReadOnly = False Then
                 ' Backspace on an empty box does nothing. Backspace (8) and Enter (13) are never
                 ' appended as characters.
-                If c = 8 And Len(_Teclado.Text) > 0 Then
-                    _Teclado.Text = _Teclado.Text.Substring(0, Len(_Teclado.Text) - 1)
+                If c = 8 And Len(txtControl.Text) > 0 Then
+                    txtControl.Text = txtControl.Text.Substring(0, Len(txtControl.Text) - 1)
                 Else
                     If c <> 8 And c <> 13 Then
-                        _Teclado.Text = _Teclado.Text & Chr(c)
+                        txtControl.Text = txtControl.Text & Chr(c)
                     End If
                 End If
             End If
@@ -172,32 +172,32 @@ Partial Public Class frmNuevaReserva
         txtNroComensales.SelectionLength = Len(txtNroComensales.TextLength)
         ' The focused box becomes the keypad target. Boxes without this handler never receive
         ' keypad input.
-        _Teclado = CType(tecla, TextBox)
-        txtNroComensales.BackColor = Visuales.ColoresTextBox.ObtenerColor_Foco
+        txtControl = CType(tecla, TextBox)
+        txtNroComensales.BackColor = jCEN.ObtenerColor_Foco
     End Sub
 
     Private Sub txtNroComensales_LostFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtNroComensales.LostFocus
-        txtNroComensales.BackColor = Visuales.ColoresTextBox.ObtenercolorTextBox
+        txtNroComensales.BackColor = jCEN.ObtenercolorTextBox
     End Sub
 
     Private Sub txtNombre_GotFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtNombre.GotFocus
         txtNombre.SelectAll()
-        _Teclado = CType(tecla, TextBox)
-        txtNombre.BackColor = Visuales.ColoresTextBox.ObtenerColor_Foco
+        txtControl = CType(tecla, TextBox)
+        txtNombre.BackColor = jCEN.ObtenerColor_Foco
     End Sub
 
     Private Sub txtNombre_LostFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtNombre.LostFocus
-        txtNombre.BackColor = Visuales.ColoresTextBox.ObtenercolorTextBox
+        txtNombre.BackColor = jCEN.ObtenercolorTextBox
     End Sub
 
     Private Sub txtTelefono_GotFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtTelefono.GotFocus
         txtTelefono.SelectAll()
-        _Teclado = CType(tecla, TextBox)
-        txtTelefono.BackColor = Visuales.ColoresTextBox.ObtenerColor_Foco
+        txtControl = CType(tecla, TextBox)
+        txtTelefono.BackColor = jCEN.ObtenerColor_Foco
     End Sub
 
     Private Sub txtTelefono_LostFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtTelefono.LostFocus
-        txtTelefono.BackColor = Visuales.ColoresTextBox.ObtenercolorTextBox
+        txtTelefono.BackColor = jCEN.ObtenercolorTextBox
     End Sub
 
     Private Sub btnAceptar_Click(ByVal tecla As Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
@@ -206,7 +206,7 @@ Partial Public Class frmNuevaReserva
         If txtNroComensales.Text.Length > 0 And txtNombre.Text.Length > 0 And txtTelefono.Text.Length > 0 Then
 
             'si viene num Reserva es porque se debe modificar. Sino crearla
-            If _NumReserva > 0 Then
+            If codigoReserva > 0 Then
                 Me.ModificarReserva()
             Else
                 Me.CrearReserva()
@@ -215,7 +215,7 @@ Partial Public Class frmNuevaReserva
             ' A customer is registered only when the e-mail is not already stored. This runs after
             ' the reservation has been saved.
             If txtCorreo.Text.Length > 0 Then
-                Dim existeCorreo As Boolean = ExisteCorreo(txtCorreo.Text)
+                Dim existeCorreo As Boolean = Me.ExisteCorreo(txtCorreo.Text)
                 If existeCorreo = False Then
                     GuardarCliente()
                 End If
@@ -225,19 +225,19 @@ Partial Public Class frmNuevaReserva
             ' read _NombreLocal, _TelefonoLocal and _IBAN.
             If _chkCorreos = True And txtCorreo.Text.Length > 0 Then
                 DatosLocal()
-                Dim enviarUnCorreo As New ServicioCorreos.EnviarCorreo(_BDLocal, _plantillaSMSSinCorreo, _NombreLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9606) & fecha.ToShortDateString, Me.email, Destinatario, Nothing, A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9651), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9692))
+                Dim enviarUnCorreo As New ServicioCorreos.EnviarCorreo(oConexion, _plantillaSMSSinCorreo, _NombreLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9606) & fecha.ToShortDateString, Me.email, txtCorreo.Text, Nothing, A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9651), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9692))
                 _EstadoCorreo = enviarUnCorreo.EnviarSendGrid()
                 ' This update runs whatever EnviarSendGrid returned.
-                _BDLocal.Update_BD_Local(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9707), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9724), "", False, A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9777) & _NumNota, False, "", "", "", -1)
+                oConexion.Update_BD_Local(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9707), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9724), "", False, A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9777) & idReserva, False, "", "", "", -1)
             End If
 
             ' SMS does not depend on e-mail, so both can be sent for the same reservation. The
             ' update below runs whatever the dialog returns.
             If _chkSMS = True Then
                 DatosLocal()
-                Dim frmEnviomail As New EnvioMensajes.frmMensaje(_IdentificadorCopiaDeSeguridad, _ClavePublica, _BDMensajes, _conex, _omail_id_restaurante, CInt(_GC_IDRemoteUser), Me.PayloadFromFile_CuerpoHTMLNota, txtTelefono.Text)
+                Dim frmEnviomail As New EnvioMensajes.frmMensaje(cnEnvioMensajes_BD2017, disco, proc, util, idioma, CInt(idCliente), Me.PayloadFromFile_CuerpoHTMLNota, txtTelefono.Text)
                 Dim respuestaemail As DialogResult = frmEnviomail.ShowDialog()
-                _BDLocal.Update_BD_Local(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9707), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9792), "", False, A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9777) & _NumNota, False, "", "", "", -1)
+                oConexion.Update_BD_Local(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9707), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9792), "", False, A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9777) & idReserva, False, "", "", "", -1)
             End If
             ' The form closes with OK only after every step has run. When validation fails, the
             ' form stays open.
@@ -255,7 +255,7 @@ Partial Public Class frmNuevaReserva
 
         ' This is a plain-text body with its fields joined in a fixed order. It expects DatosLocal
         ' to have filled the venue fields.
-        str = _NombreLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9829) & NomCliente & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9834) & fecha.ToShortDateString() & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9889) & HoraReserva & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9904) & _TelefonoLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9949) & _IBAN
+        str = _NombreLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9829) & txtNombre.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9834) & fecha.ToShortDateString() & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9889) & txtHoraReserva.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9904) & _TelefonoLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9949) & _IBAN
 
         Return str
 
@@ -268,10 +268,10 @@ Partial Public Class frmNuevaReserva
         Dim str As String = ""
 
         If _pie.Length > 0 And _cabecera.Length > 0 Then
-            str = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9962) & _TelefonoLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10019) & _IBAN & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10110) & NomCliente & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10217) & fecha.ToShortDateString & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10316) & HoraReserva & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10365) & txtNroComensales.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10412)
+            str = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9962) & _TelefonoLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10019) & _IBAN & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10110) & txtNombre.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10217) & fecha.ToShortDateString & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10316) & txtHoraReserva.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10365) & txtNroComensales.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10412)
             str = _cabecera & str & _pie
         Else
-            str = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10521) & _NombreLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10568) & _TelefonoLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10019) & _IBAN & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10649) & NomCliente & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10756) & fecha.ToShortDateString & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10316) & HoraReserva & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10365) & txtNroComensales.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10845)
+            str = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10521) & _NombreLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10568) & _TelefonoLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10019) & _IBAN & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10649) & txtNombre.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10756) & fecha.ToShortDateString & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10316) & txtHoraReserva.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10365) & txtNroComensales.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10845)
         End If
         Return str
     End Function
@@ -280,7 +280,7 @@ Partial Public Class frmNuevaReserva
     Private Sub ObtenerEncabezadoYPieCorreos()
         Dim sql As String = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(12013)
         Dim rs As Data.DataTableReader
-        rs = _BDLocal.ConsultaBD_DataTableReader(sql)
+        rs = oConexion.ConsultaBD_DataTableReader(sql)
         If rs.Read Then
             Dim nombreCarpeta As String = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(12114)
             ' Both files must exist, and the row's column must equal 4. If either check fails,
@@ -299,7 +299,7 @@ Partial Public Class frmNuevaReserva
 
     Private Sub DatosLocal()
         Dim rs As Data.DataTableReader
-        rs = _BDLocal.ConsultaBD_DataTableReader(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(12203))
+        rs = oConexion.ConsultaBD_DataTableReader(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(12203))
         ' If there are several rows, the last row's values win. If there is no row, every field
         ' keeps its previous value.
         Do While rs.Read

@@ -14,7 +14,6 @@ Partial Public Class frmNuevaReserva
 
     Private idr As Long
 
-    Private Shared instance As frmNuevaReserva
     Private ConAyudaV2 As ConexionNet
     Private txtControl As TextBox
 
@@ -58,9 +57,9 @@ Partial Public Class frmNuevaReserva
         cadena &= "FECHAINI='" + "1900-01-01" + "'"
 
 
-        ConAyudaV2.Insert_BD_Local("RESERVAS", cadena, "", False, "")
+        oConexion.Insert_BD_Local("RESERVAS", cadena, "", False, "")
         ' Clears the shared instance so it no longer points at this form once it closes.
-        frmNuevaReserva.instance = Nothing
+        frmNuevaReserva.instancia = Nothing
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
@@ -70,7 +69,7 @@ Partial Public Class frmNuevaReserva
     ''' </summary>
     Public Sub ModificarReserva()
         Dim cadena As String = ""
-        idReserva = idr
+        idReserva = codigoReserva
 
         cadena &= "FECHA='" + Me.fecha.ToShortDateString + "', "
         cadena &= "HORA='" & CStr(hora) & "', "
@@ -87,9 +86,9 @@ Partial Public Class frmNuevaReserva
         cadena &= "ENVMENSAJE=" + CStr(Me.ID_Col1) + ", "
         cadena &= "TELVISITADO=" + CStr(Me.ID_Col2) + ", "
 
-        ConAyudaV2.Update_BD_Local("RESERVAS", cadena, "", False, "CODIGO=" & CStr(idr), False, "", "", "", -1)
+        oConexion.Update_BD_Local("RESERVAS", cadena, "", False, "CODIGO=" & CStr(codigoReserva), False, "", "", "", -1)
 
-        frmNuevaReserva.instance = Nothing
+        frmNuevaReserva.instancia = Nothing
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
@@ -107,7 +106,7 @@ Partial Public Class frmNuevaReserva
         ' Marks clients that were created from this dialog.
         cadena &= "CREADOENRESERVA=TRUE"
 
-        ConAyudaV2.Insert_BD_Local("CLIENTES", cadena, "", False, "")
+        oConexion.Insert_BD_Local("CLIENTES", cadena, "", False, "")
 
     End Sub
 
@@ -119,7 +118,7 @@ Partial Public Class frmNuevaReserva
         Dim Encontrado As Boolean = False
         Dim cadena As String
         cadena = "select * from CLIENTES WHERE telefono1='" & TextoSql(valor) & "'"
-        Dim reader As DataTableReader = ConAyudaV2.ConsultaBD_DataTableReader(cadena)
+        Dim reader As DataTableReader = oConexion.ConsultaBD_DataTableReader(cadena)
 
         If reader.Read() Then
             ' A null CODIGO is stored as -1.
@@ -142,7 +141,7 @@ Partial Public Class frmNuevaReserva
 
             Dim WhereUpdate As String = "CODIGO=" & CStr(idCliente)
 
-            Dim afectados As Integer = ConAyudaV2.Update_BD_Local("CLIENTES", cadUpdate, "", False, WhereUpdate, False, "", "", "", -1)
+            Dim afectados As Integer = oConexion.Update_BD_Local("CLIENTES", cadUpdate, "", False, WhereUpdate, False, "", "", "", -1)
         End If
         Return Encontrado
     End Function
@@ -156,7 +155,7 @@ Partial Public Class frmNuevaReserva
         Dim Encontrado As Boolean = False
         Dim cadena As String
         cadena = "select * from CLIENTES WHERE Email like '%" & TextoSql(valor) & "%' OR telefono1='" & TextoSql(valor) & "'"
-        Dim reader As DataTableReader = ConAyudaV2.ConsultaBD_DataTableReader(cadena)
+        Dim reader As DataTableReader = oConexion.ConsultaBD_DataTableReader(cadena)
 
         If reader.Read() Then
             idCliente = IIf(IsDBNull(reader("CODIGO")), -1, reader("CODIGO"))
@@ -173,7 +172,7 @@ Partial Public Class frmNuevaReserva
         Dim Encontrado As Boolean = False
         Dim cadena As String
         cadena = "select * from CLIENTES WHERE telefono1='" & TextoSql(valor) & "'"
-        Dim reader As DataTableReader = ConAyudaV2.ConsultaBD_DataTableReader(cadena)
+        Dim reader As DataTableReader = oConexion.ConsultaBD_DataTableReader(cadena)
 
         If reader.Read() Then
             idCliente = IIf(IsDBNull(reader("CODIGO")), -1, reader("CODIGO"))
@@ -186,6 +185,13 @@ Partial Public Class frmNuevaReserva
         Return Encontrado
     End Function
 
+    ''' <summary>True when a client already has this e-mail address.</summary>
+    Private Function ExisteCorreo(correo As String) As Boolean
+        Dim reader As DataTableReader = oConexion.ConsultaBD_DataTableReader("select CODIGO from CLIENTES WHERE EMAIL=?", correo)
+        ExisteCorreo = reader.Read()
+        reader.Close()
+    End Function
+
     ''' <summary>
     ''' If no row matches, the text boxes stay unchanged and idCliente keeps the value it had.
     ''' </summary>
@@ -193,7 +199,7 @@ Partial Public Class frmNuevaReserva
         Dim Encontrado As Boolean = False
         Dim cadena As String
         cadena = "select * from CLIENTES WHERE codigo=" & CStr(idCli)
-        Dim reader As DataTableReader = ConAyudaV2.ConsultaBD_DataTableReader(cadena)
+        Dim reader As DataTableReader = oConexion.ConsultaBD_DataTableReader(cadena)
 
         If reader.Read() Then
             idCliente = IIf(IsDBNull(reader("CODIGO")), -1, reader("CODIGO"))
@@ -211,7 +217,7 @@ Partial Public Class frmNuevaReserva
     Public Function ObtenerCodigoCliente() As Long
         Dim id As Long = 1
 
-        Dim reader As DataTableReader = ConAyudaV2.ConsultaBD_DataTableReader("SELECT MAX(CODIGO) as CODIGO FROM CLIENTES ")
+        Dim reader As DataTableReader = oConexion.ConsultaBD_DataTableReader("SELECT MAX(CODIGO) as CODIGO FROM CLIENTES ")
         If reader.Read() Then
             id = IIf(IsDBNull(reader("CODIGO")), 1, reader("CODIGO")) + 1
         End If
@@ -227,7 +233,7 @@ Partial Public Class frmNuevaReserva
     Public Function ObtenerCodigo() As Long
         Dim id As Long = 1
 
-        Dim reader As DataTableReader = ConAyudaV2.ConsultaBD_DataTableReader("SELECT MAX(CODIGO) as CODIGO FROM RESERVAS ")
+        Dim reader As DataTableReader = oConexion.ConsultaBD_DataTableReader("SELECT MAX(CODIGO) as CODIGO FROM RESERVAS ")
         If reader.Read() Then
             id = IIf(IsDBNull(reader("CODIGO")), 1, reader("CODIGO")) + 1
         End If
@@ -256,7 +262,7 @@ Partial Public Class frmNuevaReserva
 
     Private Sub bt_salir_Click(sender As Object, e As EventArgs) Handles bt_salir.Click
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
-        frmNuevaReserva.instance = Nothing
+        frmNuevaReserva.instancia = Nothing
         Me.Close()
     End Sub
 
@@ -315,11 +321,11 @@ Partial Public Class frmNuevaReserva
     Private Sub txtCorreo_GotFocus(sender As Object, e As EventArgs) Handles txtCorreo.GotFocus
         ' Records the box that last took focus.
         txtControl = CType(sender, TextBox)
-        txtCorreo.BackColor = ColorFoco.ObtenerColor_Foco
+        txtCorreo.BackColor = jCEN.ObtenerColor_Foco
     End Sub
 
     Private Sub txtCorreo_LostFocus(sender As Object, e As EventArgs) Handles txtCorreo.LostFocus
-        txtCorreo.BackColor = ColorFoco.ObtenercolorTextBox
+        txtCorreo.BackColor = jCEN.ObtenercolorTextBox
     End Sub
 
     ''' <summary>
@@ -346,7 +352,7 @@ Partial Public Class frmNuevaReserva
 
     Private Sub btnBuscar_Click(sender As Object, e As EventArgs) Handles btnBuscar.Click
         ' The search dialog gets the same connection and server details as this form.
-        Dim frmBuscar As New frmBuscarCliente(CONEXION, miServidor, miBaseDatos, miUsuario)
+        Dim frmBuscar As New frmBuscarCliente(cnEnvioMensajes_BD2017, disco, proc, idioma)
 
         Dim resp As DialogResult = frmBuscar.ShowDialog()
         If resp = Windows.Forms.DialogResult.OK Then
@@ -389,7 +395,7 @@ Partial Public Class frmNuevaReserva
     Private Sub btnPLantilla_Click(sender As Object, e As EventArgs) Handles btnPLantilla.Click
         ' Opens the shared templates form through its Instance accessor, with this form's
         ' connection details.
-        Dim fr_principal = ServicioCorreos.frmPrincipal.Instance(CONEXION, miServidor, miBaseDatos, miUsuario)
+        Dim fr_principal = ServicioCorreos.frmPrincipal.Instance(cnEnvioMensajes_BD2017, disco, proc, idioma)
         fr_principal.Show()
     End Sub
 

@@ -41,4 +41,7 @@ Partial Class frmNuevaReserva
     Friend WithEvents Button19 As Button
     Friend WithEvents Button2 As Button
 
+
+    Private Sub inicializarFormulario()
+    End Sub
 End Class

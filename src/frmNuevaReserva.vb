@@ -123,5 +123,14 @@ Partial Public Class frmNuevaReserva
     Private idSalon As Long
     Private idMesa As Long
     Private idZonaReserva As Long
+    Private _idreserva As Long
+    Private _chkCorreos As Boolean
+    Private _chkSMS As Boolean
+    Private _plantillaSMSSinCorreo As String
+    Private _cabecera As String = ""
+    Private _pie As String = ""
+    Private _EstadoCorreo As Long
+    ' The venue's data, as DatosLocal reads it.
+    Private _NombreLocal, _IBAN, _telefono, _EmailLocal, _movil, _Direccion, _TelefonoLocal, _Horario, _CodigoPostalCiudad As String
 
 End Class

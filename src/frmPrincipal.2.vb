@@ -13,7 +13,7 @@ Partial Public Class frmPrincipal
     Dim _horaSelecCorrectamente As Boolean
     Dim _salon As String
     Dim _NumReservasSinWhatsapp As Long
-    Dim _telefonoLupaReserva As String
+    Dim _telefonoLupaReserva As String = ""
     Dim _numReservasConfirmadas As Long
     Dim _numReservasSinConfirmar As Long
     Dim _reserva_MostrandoLupa As Long
@@ -34,7 +34,6 @@ Partial Public Class frmPrincipal
     Dim _posicionYTactil As Double
     Dim _videoURL_Videos As String
 
-    Private Shared Instance As frmPrincipal
 
     Friend WithEvents bt_salir As System.Windows.Forms.Button
     Friend WithEvents gridDetalles As System.Windows.Forms.DataGridView
@@ -78,7 +77,7 @@ Partial Public Class frmPrincipal
     Private Sub bt_salir_Click(sender As Object, e As EventArgs) Handles bt_salir.Click
 
         ' The shared Instance is cleared before closing, so it no longer points at a closed form.
-        Instance = Nothing
+        m_Instance = Nothing
         Close()
 
     End Sub
@@ -173,8 +172,8 @@ Partial Public Class frmPrincipal
                         End If
                     End If
 
-                    Dim NuevaReserva As New frmNuevaReserva(_Conexion, _directorioFicheroBD, _documentDB,
-                                                            _videoURL_Videos, hora, _fecha_Selecionada,
+                    Dim NuevaReserva As New frmNuevaReserva(conexion, disco_global, proc_global,
+                                                            idioma_programa, hora, _fecha_Selecionada,
                                                             lbl_salon.Tag, turno, salon, -1)
                     Dim resultadoAltaReserva As DialogResult = NuevaReserva.ShowDialog
                     If resultadoAltaReserva = DialogResult.OK Then
@@ -442,7 +441,7 @@ Partial Public Class frmPrincipal
 
             ' The account setup dialog opens only when the Texto15357 query returns no row.
             If tieneCorreo() = False Then
-                Dim ConfiguraciónCuenta As New ServicioCorreos.FrmAltaServicio(_Conexion, _posicionXTactil, _posicionYTactil, _directorioFicheroBD, _documentDB)
+                Dim ConfiguraciónCuenta As New ServicioCorreos.FrmAltaServicio(conexion, _posicionXTactil, _posicionYTactil, disco_global, proc_global)
                 Dim respuesta = ConfiguraciónCuenta.ShowDialog()
             End If
 
@@ -494,8 +493,8 @@ Partial Public Class frmPrincipal
             btnConfirmacionReserva.Valor = False
 
             If tieneWA() = False Then
-                Dim configuraCuentaWA As New EnvioMensajes.frmAltaServicio(_Conexion, _directorioFicheroBD, _documentDB,
-                                            _gestorRedimensionarNet, _videoURL_Videos)
+                Dim configuraCuentaWA As New EnvioMensajes.frmAltaServicio(conexion, disco_global, proc_global,
+                                            objRedimensionar, idioma_programa)
 
                 configuraCuentaWA.ShowDialog()
             End If

@@ -26,7 +26,7 @@ Partial Public Class frmPrincipal
     Private mensaje_correo_mobile_final As String
     Private IdEstadoReserva As Long
     Private numReserva As Long
-    Private formatoFecha As String
+    Private formatoFecha As String = "\#MM\/dd\/yyyy\#"
 
     Private MiConexion As OleDbConnection
 
@@ -54,27 +54,27 @@ Partial Public Class frmPrincipal
 
         ' Or evaluates both sides, so TieneCorreoCliente always runs and may set IdCliente, which
         ' the chat branch below passes on.
-        If TieneTelefono(lbl_telefono.Text) = True Or TieneCorreoCliente(email) = True Then
+        If comprobarClienteEstaEnBD(lbl_telefono.Text) = True Or TieneCorreoCliente(_telefonoLupaReserva) = True Then
 
             ' The message builders read nombre_restaurante_salon, nombre_reserva and
             ' buscar_bloque_enviar_mobile, so these must be loaded from opciones_usuario first.
             RellenarVariables()
 
             If btnConfirmacionReserva.Valor = True And tieneCorreo() = True Then
-                Dim correo As New ServicioCorreos.EnviarCorreo(bd, nombre_restaurante, nombre_restaurante_salon & " - " & fecha.ToShortDateString, generarMensajeCorreo(), email, Nothing, "Su Reserva", "Reserva")
+                Dim correo As New ServicioCorreos.EnviarCorreo(_conn, nombre_restaurante_salon, nombre_restaurante_salon & " - " & _fecha_Selecionada.ToShortDateString, generarMensajeCorreo(), _telefonoLupaReserva, Nothing, "Su Reserva", "Reserva")
 
                 IdEstadoReserva = correo.EnviarSendGrid()
-                bd.Update_BD_Local("R_reserva", "confirmacion_correo", "", False, "id=" & numReserva, False, "", "", "", -1)
+                _conn.Update_BD_Local("R_reserva", "confirmacion_correo", "", False, "id=" & _reserva_MostrandoLupa, False, "", "", "", -1)
 
             End If
 
             If btnWhatsapp.Valor = True Then
                 ' CInt throws OverflowException if IdCliente exceeds the Integer range.
-                Dim frElegirMensaje As New EnvioMensajes.frmMensaje(MiConexion, NOMBRE_RESTAURANTE_RESERVA, vTipoListaAgenda, redimensionarLista, NOMBRE_LISTA_RESERVA, CInt(IdCliente), montarMensajeConfirmacion(), lbl_telefono.Text)
+                Dim frElegirMensaje As New EnvioMensajes.frmMensaje(conexion, disco_global, proc_global, objRedimensionar, idioma_programa, CInt(IdCliente), montarMensajeConfirmacion(), lbl_telefono.Text)
                 Dim retorno As DialogResult = frElegirMensaje.ShowDialog
                 ' ShowDialog blocks, so the flag is written only after the dialog closes, whatever
                 ' DialogResult it returns.
-                Dim retorno1 As Integer = bd.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & numReserva, False, "", "", "", -1)
+                Dim retorno1 As Integer = _conn.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & _reserva_MostrandoLupa, False, "", "", "", -1)
 
             End If
 
@@ -86,9 +86,9 @@ Partial Public Class frmPrincipal
 
                 RellenarVariables()
                 ' When neither phone nor address was found, -1 is passed as the client id.
-                Dim frElegirMensaje As New EnvioMensajes.frmMensaje(MiConexion, NOMBRE_RESTAURANTE_RESERVA, vTipoListaAgenda, redimensionarLista, NOMBRE_LISTA_RESERVA, -1, montarMensajeConfirmacion(), lbl_telefono.Text)
+                Dim frElegirMensaje As New EnvioMensajes.frmMensaje(conexion, disco_global, proc_global, objRedimensionar, idioma_programa, -1, montarMensajeConfirmacion(), lbl_telefono.Text)
                 Dim retorno As DialogResult = frElegirMensaje.ShowDialog
-                Dim retorno1 As Integer = bd.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & numReserva, False, "", "", "", -1)
+                Dim retorno1 As Integer = _conn.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & _reserva_MostrandoLupa, False, "", "", "", -1)
 
             Else
                 MsgBox("No se ha encontrado Teléfono o Correo perteneciente al cliente.")
@@ -111,7 +111,7 @@ Partial Public Class frmPrincipal
               "FROM clientes_lista_negra_correo " &
               "WHERE correo = '" & correo.Replace("'", "''") & "';"
 
-        mydtr = bd.ConsultaBD_DataTableReader(sql)
+        mydtr = _conn.ConsultaBD_DataTableReader(sql)
 
         ' Only the first matching row is read; true means the address was found in
         ' clientes_lista_negra_correo.
@@ -136,7 +136,7 @@ Partial Public Class frmPrincipal
 
         Dim mensaje As String = ""
 
-        mensaje = nombre_restaurante_salon & ", le confirma su reserva a nombre de " & lbl_nombre.Text & ", el día " & fecha.ToShortDateString & ", a las " & lbl_hora.Text & ", para " & buscar_bloque_enviar_mobile & " comensales, pudiendo ser hasta " & nombre_reserva
+        mensaje = nombre_restaurante_salon & ", le confirma su reserva a nombre de " & lbl_nombre.Text & ", el día " & _fecha_Selecionada.ToShortDateString & ", a las " & lbl_hora.Text & ", para " & buscar_bloque_enviar_mobile & " comensales, pudiendo ser hasta " & nombre_reserva
 
         Return mensaje
 
@@ -146,7 +146,7 @@ Partial Public Class frmPrincipal
 
         ' Every row overwrites the fields, so the last row wins; with no rows, the fields keep
         ' their previous values.
-        Dim mydtr As DataTableReader = bd.ConsultaBD_DataTableReader("SELECT * FROM opciones_usuario;")
+        Dim mydtr As DataTableReader = _conn.ConsultaBD_DataTableReader("SELECT * FROM opciones_usuario;")
 
         While mydtr.Read
 
@@ -176,7 +176,7 @@ Partial Public Class frmPrincipal
         If mensaje_correo_mobile_final.Length > 0 And mensaje_correo_mobile.Length > 0 Then
 
             Msg = "<h3>" & buscar_bloque_enviar_mobile & "</h3>" & "<br>" & " Estimado/a " & nombre_reserva & " le confirmamos la reserva, indicada más abajo. " &
-                  "<br><br> La reserva queda registrada a nombre de " & lbl_nombre.Text & " para el día " & fecha.ToShortDateString & "  a las " & lbl_hora.Text & ", para " & lbl_comensales.Text & " comensales. <br><br> Reciba un cordial saludo.<br><br>"
+                  "<br><br> La reserva queda registrada a nombre de " & lbl_nombre.Text & " para el día " & _fecha_Selecionada.ToShortDateString & "  a las " & lbl_hora.Text & ", para " & lbl_comensales.Text & " comensales. <br><br> Reciba un cordial saludo.<br><br>"
 
             ' The result is header, then body, then footer. The body ends with extra line breaks
             ' so it stays apart from the footer.
@@ -185,7 +185,7 @@ Partial Public Class frmPrincipal
         Else
 
             Msg = "<h3>" & nombre_restaurante_salon & " - " & buscar_bloque_enviar_mobile & "</h3>" & "<br>" & " Estimado/a " & nombre_reserva & " le confirmamos la reserva, indicada más abajo. " &
-                  "<br><br> La reserva queda registrada a nombre de " & lbl_nombre.Text & " para el día " & fecha.ToShortDateString & "  a las " & lbl_hora.Text & ", para " & lbl_comensales.Text & " comensales. <br><br> Reciba un cordial saludo."
+                  "<br><br> La reserva queda registrada a nombre de " & lbl_nombre.Text & " para el día " & _fecha_Selecionada.ToShortDateString & "  a las " & lbl_hora.Text & ", para " & lbl_comensales.Text & " comensales. <br><br> Reciba un cordial saludo."
 
         End If
 
@@ -197,7 +197,7 @@ Partial Public Class frmPrincipal
     Private Sub CargarPlantillaCorreo()
 
         Dim sql As String = "SELECT * FROM opciones_correo;"
-        Dim mydtr As DataTableReader = bd.ConsultaBD_DataTableReader(sql)
+        Dim mydtr As DataTableReader = _conn.ConsultaBD_DataTableReader(sql)
 
         ' Only the first row of opciones_correo is used.
         If mydtr.Read Then
@@ -223,11 +223,11 @@ Partial Public Class frmPrincipal
     Private Sub cmdListadosReserva_Click(sender As Object, e As EventArgs) Handles cmdListadosReserva.Click
 
         ' The external connection is opened only when closed and is left open for later clicks.
-        If MiConexionExterna.State = ConnectionState.Closed Then MiConexionExterna.Open()
+        If conexionLocal.State = ConnectionState.Closed Then conexionLocal.Open()
 
-        bdExterna = New ConexionNet(MiConexionExterna)
+        bdExterna = New ConexionNet(conexionLocal)
 
-        Principal.CrearListadoReservasExterno(bd, bdExterna, redimensionarLista, coleorearlistadoExterno, NOMBRE_LISTA_RESERVA, NOMBRE_LISTA_ARCHIVO_RESERVA, NOMBRE_RESTAURANTE_RESERVA, vTipoListaAgenda)
+        Principal.CrearListadoReservasExterno(_conn, bdExterna, objRedimensionar, _ColoresNet, idioma_programa, NOMBRE_LISTA_ARCHIVO_RESERVA, disco_global, proc_global)
 
     End Sub
 
@@ -242,10 +242,10 @@ Partial Public Class frmPrincipal
 
         ' Nothing is added around the formatted date, so formatoFecha must produce the complete
         ' date literal the provider expects.
-        sql = sql & "WHERE dia_reserva=" & Format(diaSeleccionado, formatoFecha) & " "
+        sql = sql & "WHERE dia_reserva=" & Format(_fecha_Selecionada, formatoFecha) & " "
         sql &= "ORDER BY hora_reserva, nombre_reserva "
 
-        Dim tabla As DataTable = bd.ConsultaBD_DataTable(sql)
+        Dim tabla As DataTable = _conn.ConsultaBD_DataTable(sql)
         tabla.TableName = "ListaReservas"
 
         gridCitas.DataSource = tabla
@@ -277,7 +277,7 @@ Partial Public Class frmPrincipal
 
 
     Private Sub cmdVerLista_Click(sender As Object, e As EventArgs) Handles cmdVerLista.Click
-        lblFechaLista.Text = diaSeleccionado.ToShortDateString
+        lblFechaLista.Text = _fecha_Selecionada.ToShortDateString
         ' The main controls stay hidden while the list is shown; Button6 restores them.
         OcultarMostrarPaneles(False)
 

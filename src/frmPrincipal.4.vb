@@ -49,37 +49,37 @@ Partial Public Class frmPrincipal
         If e.RowIndex > -1 Then
             If gridCitas.Columns("colMensaje").Index = e.ColumnIndex Then
                 Dim telefono As String = CStr(gridCitas.Rows(e.RowIndex).Cells("colTelefono").Value)
-                IdReservaMover = CLng(gridCitas.Rows(e.RowIndex).Cells("colIdReserva").Value)
-                CargarDatosEnLupa(CStr(IdReservaMover))
-                CargarDatosCorreo()
-                Dim frmMsg As New EnvioMensajes.frmMensaje(conexion, disco_global, proc_global, objRedimensionar, idioma_programa, CInt(IdReserva), ObtenerTextoMensaje(), telefono)
+                _reserva_MostrandoLupa = CLng(gridCitas.Rows(e.RowIndex).Cells("colIdReserva").Value)
+                CargarDatosEnLupa(CStr(_reserva_MostrandoLupa))
+                RellenarVariables()
+                Dim frmMsg As New EnvioMensajes.frmMensaje(conexion, disco_global, proc_global, objRedimensionar, idioma_programa, CInt(IdReserva), montarMensajeConfirmacion(), telefono)
                 Dim resultado As DialogResult = frmMsg.ShowDialog()
                 ' The booking is marked as messaged whatever the dialog returned.
-                Dim filas As Integer = conexion3.Update_BD_Local("reservas", "mensaje_enviado = True", "", False, "IdReserva = " & CStr(IdReservaMover), False, "", "", "", -1L)
+                Dim filas As Integer = _conn.Update_BD_Local("reservas", "mensaje_enviado = True", "", False, "IdReserva = " & CStr(_reserva_MostrandoLupa), False, "", "", "", -1L)
             ElseIf gridCitas.Columns("colCorreo").Index = e.ColumnIndex Then
                 email_global = CStr(gridCitas.Rows(e.RowIndex).Cells("colEmail").Value)
-                IdReservaMover = CLng(gridCitas.Rows(e.RowIndex).Cells("colIdReserva").Value)
-                CargarDatosEnLupa(CStr(IdReservaMover))
+                _reserva_MostrandoLupa = CLng(gridCitas.Rows(e.RowIndex).Cells("colIdReserva").Value)
+                CargarDatosEnLupa(CStr(_reserva_MostrandoLupa))
                 ' A usable address sends straight away. Otherwise the user may pick one, and only
                 ' an OK result continues.
                 If EsEmailValido(email_global) Then
-                    CargarDatosCorreo()
+                    RellenarVariables()
                     If tieneCorreo() Then
-                        Dim correo As New ServicioCorreos.EnviarCorreo(conexion3, usuario_global, password_global & " - " & fechaIni.ToShortDateString(), ObtenerCuerpoCorreo(), email_global, Nothing, "Remitente", "remitente@example.com")
+                        Dim correo As New ServicioCorreos.EnviarCorreo(_conn, nombre_restaurante_salon, nombre_restaurante_salon & " - " & _fecha_Selecionada.ToShortDateString(), generarMensajeCorreo(), email_global, Nothing, "Remitente", "remitente@example.com")
                         Activo = correo.EnviarSendGrid()
                         ' The flag is written whatever value EnviarSendGrid returned.
-                        Dim filasCorreo As Integer = conexion3.Update_BD_Local("reservas", "correo_enviado = True", "", False, "IdReserva = " & CStr(IdReservaMover), False, "", "", "", -1L)
+                        Dim filasCorreo As Integer = _conn.Update_BD_Local("reservas", "correo_enviado = True", "", False, "IdReserva = " & CStr(_reserva_MostrandoLupa), False, "", "", "", -1L)
                     End If
                 Else
                     Dim frmBuscar As New frmBuscarEmail(conexion, disco_global, proc_global, idioma_programa)
                     Dim resultadoBuscar As DialogResult = frmBuscar.ShowDialog()
                     If resultadoBuscar = System.Windows.Forms.DialogResult.OK Then
                         email_global = frmBuscar.Destinatario
-                        CargarDatosCorreo()
+                        RellenarVariables()
                         If tieneCorreo() Then
-                            Dim correo2 As New ServicioCorreos.EnviarCorreo(conexion3, usuario_global, password_global & " - " & fechaIni.ToShortDateString(), ObtenerCuerpoCorreo(), email_global, Nothing, "Remitente", "remitente@example.com")
+                            Dim correo2 As New ServicioCorreos.EnviarCorreo(_conn, nombre_restaurante_salon, nombre_restaurante_salon & " - " & _fecha_Selecionada.ToShortDateString(), generarMensajeCorreo(), email_global, Nothing, "Remitente", "remitente@example.com")
                             Activo = correo2.EnviarSendGrid()
-                            conexion3.Update_BD_Local("reservas", "correo_enviado = True", "", False, "IdReserva = " & CStr(IdReservaMover), False, "", "", "", -1L)
+                            _conn.Update_BD_Local("reservas", "correo_enviado = True", "", False, "IdReserva = " & CStr(_reserva_MostrandoLupa), False, "", "", "", -1L)
                         End If
                     End If
                 End If
@@ -87,7 +87,7 @@ Partial Public Class frmPrincipal
         End If
     End Sub
 
-    Private Sub gridDetalles_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub gridDetalles_DoubleClick(sender As Object, e As EventArgs) Handles gridDetalles.DoubleClick
         Dim fecha, encabezado As String
         Dim columna As Integer
         Dim fila As Integer = gridDetalles.CurrentCell.RowIndex
@@ -100,14 +100,14 @@ Partial Public Class frmPrincipal
         If fecha <> "" Then
             If gridDetalles.SelectedCells.Count > 0 Then
                 CargarDatosEnLupa(CStr(gridDetalles.Rows(fila).Cells(col).Tag))
-                If Not (fechaIni > Now) Then
+                If Not (_fecha_Selecionada > Now) Then
                     If Format(fecha, "yyyyMMdd") < Format(Now, "yyyyMMdd") Then
                         ' This notice is informational only. The booking form still opens
                         ' afterwards.
                         Dim respuesta As MsgBoxResult = MsgBox("La fecha seleccionada ya ha pasado.", MsgBoxStyle.Information, "Aviso")
                     End If
                 End If
-                Dim frmReserva As New frmNuevaReserva(conexion, disco_global, proc_global, idioma_programa, CDate(fecha), fechaIni, CStr(lbl_salon.Tag), encabezado, CStr(columna), IdReservaMover)
+                Dim frmReserva As New frmNuevaReserva(conexion, disco_global, proc_global, idioma_programa, CDate(fecha), _fecha_Selecionada, CStr(lbl_salon.Tag), encabezado, CStr(columna), _reserva_MostrandoLupa)
                 Dim resultado As DialogResult = frmReserva.ShowDialog()
                 ' Only an OK result hides the detail panel and reloads the bookings.
                 If resultado = System.Windows.Forms.DialogResult.OK Then
@@ -119,63 +119,63 @@ Partial Public Class frmPrincipal
         End If
     End Sub
 
-    Private Sub cmdPlantilla_Click(sender As Object, e As EventArgs)
+    Private Sub cmdPlantilla_Click(sender As Object, e As EventArgs) Handles cmdPlantilla.Click
         Dim frmPlantilla As New ServicioCorreos.frmPlantillaReserva(conexion, Me.Width, CDbl(Me.Height), disco_global, proc_global)
         Dim resultado As DialogResult = frmPlantilla.ShowDialog()
     End Sub
 
-    Private Sub cmdDiaSiguiente_Click(sender As Object, e As EventArgs)
+    Private Sub cmdDiaSiguiente_Click(sender As Object, e As EventArgs) Handles cmdDiaSiguiente.Click
         ' fechaFin is the day shown in the appointment list, and each click moves it by one day.
-        fechaFin = fechaFin.AddDays(1)
-        lblFechaLista.Text = fechaFin.ToShortDateString()
-        CargarListaCitas()
+        _fecha_Selecionada = _fecha_Selecionada.AddDays(1)
+        lblFechaLista.Text = _fecha_Selecionada.ToShortDateString()
+        ListarListasReserva()
     End Sub
 
-    Private Sub cmdDiaAnterior_Click(sender As Object, e As EventArgs)
-        fechaFin = fechaFin.AddDays(-1)
-        lblFechaLista.Text = fechaFin.ToShortDateString()
-        CargarListaCitas()
+    Private Sub cmdDiaAnterior_Click(sender As Object, e As EventArgs) Handles cmdDiaAnterior.Click
+        _fecha_Selecionada = _fecha_Selecionada.AddDays(-1)
+        lblFechaLista.Text = _fecha_Selecionada.ToShortDateString()
+        ListarListasReserva()
     End Sub
 
-    Private Sub tmrMovimiento_Tick(sender As Object, e As EventArgs)
+    Private Sub tmrMovimiento_Tick(sender As Object, e As EventArgs) Handles tmrMovimiento.Tick
         ' And binds tighter than Or, so this reads (moving right and past PunToca.X) or (moving
         ' left and past it). Until then the panel travels along a straight line.
-        If incremento > 0 And pnlPendiente.Left > PunToca.X Or incremento < 0 And pnlPendiente.Left < PunToca.X Then
-            If moviendo Then
+        If _PasoX_Eliminar > 0 And _Panel_eliminarReserva.Left > _ubicacionFinalPanelLupa.X Or _PasoX_Eliminar < 0 And _Panel_eliminarReserva.Left < _ubicacionFinalPanelLupa.X Then
+            If _controlPruebas Then
                 ' Each tick takes 4 px of width and 1 of height, and Top moves down 1, so the
                 ' bottom edge stays put while the panel shrinks.
-                pnlPendiente.Width = pnlPendiente.Width - 4
-                pnlPendiente.Height = pnlPendiente.Height - 1
-                pnlPendiente.Top = pnlPendiente.Top + 1
-                pnlPendiente.SendToBack()
+                _Panel_eliminarReserva.Width = _Panel_eliminarReserva.Width - 4
+                _Panel_eliminarReserva.Height = _Panel_eliminarReserva.Height - 1
+                _Panel_eliminarReserva.Top = _Panel_eliminarReserva.Top + 1
+                _Panel_eliminarReserva.SendToBack()
                 ' Once either side reaches zero, the one-shot tmrEsperaBorrar takes over to hide
                 ' the delete button and reload.
-                If pnlPendiente.Height <= 0 Or pnlPendiente.Width <= 0 Then
+                If _Panel_eliminarReserva.Height <= 0 Or _Panel_eliminarReserva.Width <= 0 Then
                     tmrMovimiento.Enabled = False
-                    moviendo = False
+                    _controlPruebas = False
                     tmrEsperaBorrar.Enabled = True
-                    pnlPendiente.Visible = False
+                    _Panel_eliminarReserva.Visible = False
                 End If
             Else
                 tmrMovimiento.Enabled = False
-                moviendo = False
+                _controlPruebas = False
             End If
         Else
             ' Top follows y = pendiente * x + varianza. For example, with pendiente 0.5, varianza
             ' 10 and Left 100, Top becomes 60.
-            pnlPendiente.Left = pnlPendiente.Left + incremento
-            pnlPendiente.Top = CInt(pendiente * pnlPendiente.Left + varianza)
+            _Panel_eliminarReserva.Left = _Panel_eliminarReserva.Left + _PasoX_Eliminar
+            _Panel_eliminarReserva.Top = CInt(_PendienteYPanelLupaBorrada * _Panel_eliminarReserva.Left + _ordenadaOrigen_ReservaBorrada)
         End If
     End Sub
 
     ''' <summary>
     ''' Runs once: it disables itself on the first tick.
     ''' </summary>
-    Private Sub tmrEsperaBorrar_Tick(sender As Object, e As EventArgs)
+    Private Sub tmrEsperaBorrar_Tick(sender As Object, e As EventArgs) Handles tmrEsperaBorrar.Tick
         cmdEliminar.Visible = False
         tmrEsperaBorrar.Enabled = False
         CargarReservas()
-        moviendo = False
+        _controlPruebas = False
     End Sub
 
     ''' <summary>
@@ -194,25 +194,34 @@ Partial Public Class frmPrincipal
     End Property
 
     Public Sub lanzarPrincipal()
-
+        InitializeComponent()
         CargarIdiomas()
 
         ' Colouring goes first, then the current size is stored as the 1:1 reference for later
         ' resizes.
-        objColorear.ColorearFormulario(Me)  'color del formulario y la línea horizontal
-        objRedimensionar.ObtenerDimensiones(CInt(origAncho), CInt(origAlto)) 'dimensiones originales del ancho y el alto
+        _ColoresNet.ColorearFormulario(Me)  'color del formulario y la línea horizontal
+        objRedimensionar.ObtenerDimensiones(origAncho, origAlto) 'dimensiones originales del ancho y el alto
         objRedimensionar.CambiarTamaño(Me, Me.Width, Me.Height, origAncho, origAlto) 'para que se redimensione con el tamaño
         origAncho = Me.Width
         origAlto = Me.Height
 
         traducirFormulario()
 
-        ColorLetra = objColorear.Obtenercolorletra 'para tener el color de letra
+        ColorLetra = _ColoresNet.Obtenercolorletra 'para tener el color de letra
         ' colores
-        color_hijo = objColorear.ObtenercolorHijo 'para tener el color del fondo en los hijos
-        color_padre = objColorear.ObtenerColorPadre 'para tener el color de fondo en el padre
+        color_hijo = _ColoresNet.ObtenercolorHijo 'para tener el color del fondo en los hijos
+        color_padre = _ColoresNet.ObtenerColorPadre 'para tener el color de fondo en el padre
 
     End Sub
+
+    Private Sub CargarIdiomas()
+        idiomas = New IdiomasNet
+    End Sub
+
+    ''' <summary>True when the address has a name, one @ and a domain with a dot, e.g. ana@bar.es.</summary>
+    Friend Shared Function EsEmailValido(correo As String) As Boolean
+        Return correo IsNot Nothing AndAlso System.Text.RegularExpressions.Regex.IsMatch(correo.Trim, "^[^@\s]+@[^@\s]+\.[^@\s]+$")
+    End Function
 
     Private Sub traducirFormulario()
         ' Spanish is the form's own language, so it is not translated.

@@ -11,15 +11,26 @@ Partial Public Class frmPrincipal
 
     Friend WithEvents objPanel_salones As PanelTactil2017.ObjetoPanel
 
-    Sub New(conexion As OleDbConnection, disco As String, proc As String, idiomaTrad As String)
-        objConexion = conexion
-        _conn = New ConexionNet(objConexion)
-        Me.disco = disco
-        Me._proc = proc
+    ' The Jet provider prefix of a connection string; the file name follows it.
+    Const PROVIDER_EXCEL As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source="
+    Dim _directorioPrincipal As String
+    Dim _USCMySqlConexionGestion As String
+    Dim _fechaguardar As Date
+    Dim verHoras As Boolean
+    Dim _minut_cambio As Integer
+    Dim _fechain As Date
+    Dim _Fechafin As Date
+    Dim colorLetraOptimo As Color
 
-        colorear = New ColorearNet(objConexion, disco, _proc, System.Reflection.Assembly.GetExecutingAssembly().GetName().Name & "-" & Me.GetType.ToString)
-        _RedimensionarNet = New RedimensionarNet(objConexion, disco, _proc)
-        _idiomaTradicional = idiomaTrad
+    Sub New(conexion As OleDbConnection, disco As String, proc As String, idiomaTrad As String)
+        Me.conexion = conexion
+        _conn = New ConexionNet(conexion)
+        disco_global = disco
+        proc_global = proc
+
+        _ColoresNet = New ColorearNet(conexion, disco_global, proc_global, System.Reflection.Assembly.GetExecutingAssembly().GetName().Name & "-" & Me.GetType.ToString)
+        objRedimensionar = New RedimensionarNet(conexion, disco_global, proc_global)
+        idioma_programa = idiomaTrad
 
         _directorioPrincipal = disco & proc
         AbroConexionInformes()
@@ -31,28 +42,28 @@ Partial Public Class frmPrincipal
 
     End Sub
     Sub New()
-        ObtenerDisco_Procesador(disco, _proc)
+        ObtenerDisco_Procesador(disco_global, proc_global)
 
         _conn = UtilidadesNet.ConexionNet.AbrirConexion
-        objConexion = _conn._conexion
+        conexion = _conn._conexion
 
-        _RedimensionarNet = New RedimensionarNet(objConexion, disco, _proc)
+        objRedimensionar = New RedimensionarNet(conexion, disco_global, proc_global)
 
-        colorear = New ColorearNet(objConexion, disco, _proc, System.Reflection.Assembly.GetExecutingAssembly().GetName().Name & "-" & Me.GetType.ToString)
+        _ColoresNet = New ColorearNet(conexion, disco_global, proc_global, System.Reflection.Assembly.GetExecutingAssembly().GetName().Name & "-" & Me.GetType.ToString)
 
-        _directorioPrincipal = disco & _proc
+        _directorioPrincipal = disco_global & proc_global
         AbroConexionInformes()
 
         _USCMySqlConexionGestion = obtenerNombreBD()
 
         Dim rs As DataTableReader
         Dim ssql As String
-        _idiomaTradicional = "ESP"
+        idioma_programa = "ESP"
         ssql = "select *from configuracion where codigo='Idioma'"
         rs = _conn.ConsultaBD_DataTableReader(ssql)
         ' The language falls back to "ESP" both when the row is missing and when valor is null.
         If rs.Read = True Then
-            _idiomaTradicional = IIf(IsDBNull(rs!valor) = True, "ESP", rs!valor)
+            idioma_programa = IIf(IsDBNull(rs!valor) = True, "ESP", rs!valor)
         End If
 
         lanzarPrincipal()
@@ -104,11 +115,11 @@ Partial Public Class frmPrincipal
 
     Private Sub frmPrincipal_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Load builds a new wrapper over objConexion, replacing the one made by the constructor.
-        _conn = New ConexionNet(objConexion)
+        _conn = New ConexionNet(conexion)
         PantallaInicial()
 
-        Label2.BackColor = colorear.ObtenerColor_Foco
-        _DescripcionFoto = fr_borrando.Size
+        Label2.BackColor = _ColoresNet.ObtenerColor_Foco
+        _tmgReserva = fr_borrando.Size
     End Sub
 
     Public Sub PantallaInicial()
@@ -116,15 +127,15 @@ Partial Public Class frmPrincipal
         btnConfirmacionReserva.Left = Label4.Left + Label4.Width
         btnWhatsapp.Left = btnConfirmacionReserva.Left
 
-        _fecha_aux = Date.Now
-        _fechaguardar = _fecha_aux
-        lblFecha.Text = "Reservas " & _fecha_aux.ToShortDateString
+        _fecha_Selecionada = Date.Now
+        _fechaguardar = _fecha_Selecionada
+        lblFecha.Text = "Reservas " & _fecha_Selecionada.ToShortDateString
 
         cargarsalones()
         verHoras = False
         Label9.BackColor = color_padre
-        Label6.BackColor = colorear.ObtenerColor_Barras
-        Label7.BackColor = colorear.ObtenerColor_Barras
+        Label6.BackColor = _ColoresNet.ObtenerColor_Barras
+        Label7.BackColor = _ColoresNet.ObtenerColor_Barras
 
         CargarDatos()
     End Sub
@@ -171,7 +182,7 @@ Partial Public Class frmPrincipal
             End If
 
             Dim c = New Salon(rs("codigo"), rs("Nombre"), "", rs("Plazas"), rs("color"), rs("descripcion"), rs("Visible"))
-            objPanel_salones = CrearObjetoPanel(c, rs("Nombre"), "", colorear.ObtenerColor_MarcoBoton, colorLetraOptimo, dia, rs("descripcion"), True, 20, FontStyle.Bold)
+            objPanel_salones = CrearObjetoPanel(c, rs("Nombre"), "", _ColoresNet.ObtenerColor_MarcoBoton, colorLetraOptimo, dia, rs("descripcion"), True, 20, FontStyle.Bold)
             AddHandler objPanel_salones.ClickBoton, AddressOf objPanel_salones_Click
 
             listaObj.Add(objPanel_salones)
@@ -234,6 +245,22 @@ Partial Public Class frmPrincipal
         Next
     End Sub
 
+    ''' <summary>
+    ''' Builds the hour rows of a shift from desde to hasta. An empty bound is left out, so
+    ''' rellenarHoras' own default stands for it.
+    ''' </summary>
+    Sub CargarCabecera_HoraTurno(ByVal desde As String, ByVal hasta As String)
+        If desde = "" And hasta = "" Then
+            rellenarHoras()
+        ElseIf desde = "" Then
+            rellenarHoras(, hasta)
+        ElseIf hasta = "" Then
+            rellenarHoras(desde)
+        Else
+            rellenarHoras(desde, hasta)
+        End If
+    End Sub
+
     Private Sub rellenarHoras(Optional ByVal Desde As String = "06:00", Optional ByVal hasta As String = "03:00")
         _fechain = Desde
         _Fechafin = hasta
@@ -267,7 +294,7 @@ Partial Public Class frmPrincipal
     End Sub
 
     Public Sub PonerReservas()
-        Dim formato As String = "#"
+        Dim formato As String = "MM\/dd\/yyyy"
         If Not _conn Is Nothing Then
             If LCase(_conn._conexion.ConnectionString).Contains("adfcrestauracion") Or LCase(_conn._conexion.ConnectionString).Contains("adfcbuffet") Then formato = "#0.00"
         End If
@@ -276,7 +303,7 @@ Partial Public Class frmPrincipal
         Dim ssql As String
         ' Only reservations for _fecha_aux that have no row in reservasmesas are shown. The date
         ' goes between # delimiters, using the format chosen above.
-        ssql = "select reservas.*,telfcontacto ,Salones.Nombre nombre,nomcontacto from reservas,Contactos,salones where contactos.codigo=reservas.codcontacto and salones.codigo=reservas.codsalon and reservas.fecha=#" & Format(_fecha_aux, formato) & "# and numreserva not in( select numreserva from reservasmesas)"
+        ssql = "select reservas.*,telfcontacto ,Salones.Nombre nombre,nomcontacto from reservas,Contactos,salones where contactos.codigo=reservas.codcontacto and salones.codigo=reservas.codsalon and reservas.fecha=#" & Format(_fecha_Selecionada, formato) & "# and numreserva not in( select numreserva from reservasmesas)"
         Dim rs As DataTableReader = _conn.ConsultaBD_DataTableReader(ssql)
         Dim ff As Integer
         Dim cc As Integer
