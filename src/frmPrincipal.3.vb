@@ -276,6 +276,17 @@ Partial Public Class frmPrincipal
     End Sub
 
 
+    ''' <summary>
+    ''' The list's own columns are not bound, so that the grid still makes a column of each field
+    ''' the query selects: they take the phone and the booking's number from the row's fields.
+    ''' </summary>
+    Private Sub gridCitas_DataBindingComplete(sender As Object, e As DataGridViewBindingCompleteEventArgs) Handles gridCitas.DataBindingComplete
+        For Each fila As DataGridViewRow In gridCitas.Rows
+            fila.Cells("colTelefono").Value = fila.Cells("telefono_reserva").Value
+            fila.Cells("colIdReserva").Value = fila.Cells("id_evento").Value
+        Next
+    End Sub
+
     Private Sub cmdVerLista_Click(sender As Object, e As EventArgs) Handles cmdVerLista.Click
         lblFechaLista.Text = _fecha_Selecionada.ToShortDateString
         ' The main controls stay hidden while the list is shown; Button6 restores them.

@@ -137,7 +137,7 @@ Partial Public Class frmPrincipal
         Colocar(Me.GroupBox3, Me.Label2, "Label2", "Lista", 117, 96, 108, 26)
         Colocar(Me, Me.Panel1, "Panel1", "", 785, 645, 230, 90)
         Colocar(Me.Panel1, Me.bt_salir, "bt_salir", "Salir", 0, 0, 110, 86)
-        Colocar(Me.Panel1, Me.cmdEliminar, "cmdEliminar", "", 130, 0, 96, 86)
+        Colocar(Me, Me.cmdEliminar, "cmdEliminar", "", 915, 645, 96, 86)
         Me.cmdEliminar.BorderStyle = BorderStyle.FixedSingle
         Me.cmdEliminar.BackColor = Color.DimGray
         Me.cmdEliminar.Visible = False
@@ -187,14 +187,15 @@ Partial Public Class frmPrincipal
         Me.colCorreo.Text = "Correo"
         Me.colCorreo.UseColumnTextForButtonValue = True
         Me.colTelefono.Name = "colTelefono"
-        Me.colTelefono.DataPropertyName = "telefono_reserva"
         Me.colEmail.Name = "colEmail"
-        Me.colEmail.DataPropertyName = "email"
         Me.colIdReserva.Name = "colIdReserva"
-        Me.colIdReserva.DataPropertyName = "id_evento"
         Me.gridCitas.Columns.AddRange(New DataGridViewColumn() {Me.colMensaje, Me.colCorreo, Me.colTelefono, Me.colEmail, Me.colIdReserva})
         Colocar(Me.frListaReservas, Me.gridCitas, "gridCitas", "", 5, 46, 750, 528)
 
+        ' The panels that cover the grid go in front of it.
+        Me.fr_lupa.BringToFront()
+        Me.fr_borrando.BringToFront()
+        Me.frListaReservas.BringToFront()
         Me.ResumeLayout(False)
     End Sub
 

@@ -43,8 +43,8 @@ Friend Module Ayuda
         Return vistos
     End Function
 
-    ''' <summary>Raises a control's protected event method, as the user's action does.</summary>
-    Sub Lanzar(control As Control, metodo As String, argumento As EventArgs)
+    ''' <summary>Raises a control's (or timer's) protected event method, as the user's action does.</summary>
+    Sub Lanzar(control As Object, metodo As String, argumento As EventArgs)
         control.GetType().GetMethod(metodo, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(control, {argumento})
     End Sub
 
