@@ -14,6 +14,10 @@ Partial Public Class frmNuevaReserva
     Inherits System.Windows.Forms.Form
 
 #Region "Inicializacion"
+    Private Sub frmNuevaReserva_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        pantallaPrincipal()
+    End Sub
+
     ''' <summary>
     ''' Sets the default time, date and channel flags for a new reservation. The loading of an
     ''' existing reservation runs last, so its stored time replaces the default set below.
