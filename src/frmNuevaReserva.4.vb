@@ -329,12 +329,13 @@ Partial Public Class frmNuevaReserva
     End Sub
 
     ''' <summary>
-    ''' Text in the email box is searched with BuscarClienteTelefono, i.e. as an exact telefono1
-    ''' match. More than 3 characters are required, which matches the 4 character message.
+    ''' Text in the email box is searched with BuscarClienteEmail, i.e. as an email substring or an
+    ''' exact telefono1 match. More than 3 characters are required, which matches the 4 character
+    ''' message.
     ''' </summary>
     Private Sub picCorreo_Click(sender As Object, e As EventArgs) Handles picCorreo.Click
         If txtCorreo.Text.Length > 3 Then
-            If BuscarClienteTelefono(txtCorreo.Text) Then
+            If BuscarClienteEmail(txtCorreo.Text) Then
                 lblNoEncontrado.Visible = False
                 txtNroComensales.Focus()
             Else
