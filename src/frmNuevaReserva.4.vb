@@ -368,6 +368,8 @@ Partial Public Class frmNuevaReserva
         ' SelectionEnd is used, so when a range is selected, its last day becomes the booking
         ' date.
         fecha = Me.mv_Reserva.SelectionEnd
+        lblFecha.Tag = fecha
+        lblFecha.Text = fecha.ToShortDateString()
     End Sub
 
     ''' <summary>
