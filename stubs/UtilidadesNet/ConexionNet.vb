@@ -71,7 +71,7 @@ Namespace Global.UtilidadesNet
         Private Shared Function Asignaciones(campos As String) As List(Of String())
             Dim pares As New List(Of String())
             For Each m As Match In Regex.Matches(campos, "\s*([^=,]+?)\s*(?:=\s*((?:'[^']*')+|[^,]*?)\s*)?(?:,|$)")
-                If m.Groups(1).Value.Length > 0 Then pares.Add({m.Groups(1).Value, If(m.Groups(2).Success, m.Groups(2).Value, "TRUE")})
+                If m.Groups(1).Value.Trim().Length > 0 Then pares.Add({m.Groups(1).Value, If(m.Groups(2).Success, m.Groups(2).Value, "TRUE")})
             Next
             Return pares
         End Function
