@@ -129,11 +129,11 @@ Partial Class frmNuevaReserva
         Situar(Me, Me.btnDiaMas, "btnDiaMas", ">", 730, 8, 40, 36)
         Situar(Me, Me.mv_Reserva, "mv_Reserva", "", 490, 52, 230, 165)
         Me.mv_Reserva.MaxSelectionCount = 1
-        Situar(Me, Me.Label4, "Label4", "Hora", 490, 244, 60, 26)
-        Situar(Me, Me.Button78, "Button78", "-15", 550, 236, 50, 40)
-        Situar(Me, Me.txtHoraReserva, "txtHoraReserva", "", 605, 240, 110, 30)
-        Situar(Me, Me.Button79, "Button79", "+15", 720, 236, 50, 40)
-        Situar(Me, Me.Label7, "Label7", "15 minutos", 605, 280, 110, 26)
+        Situar(Me, Me.Label4, "Label4", "Hora", 490, 318, 60, 26)
+        Situar(Me, Me.Button78, "Button78", "-15", 550, 310, 50, 40)
+        Situar(Me, Me.txtHoraReserva, "txtHoraReserva", "", 605, 314, 110, 30)
+        Situar(Me, Me.Button79, "Button79", "+15", 720, 310, 50, 40)
+        Situar(Me, Me.Label7, "Label7", "15 minutos", 605, 354, 110, 26)
 
         ' Commands.
         Situar(Me, Me.btnAceptar, "btnAceptar", "Aceptar", 790, 8, 200, 70)
