@@ -56,6 +56,172 @@ Partial Class frmBuscarCliente
     Friend WithEvents btnLimpiar As System.Windows.Forms.Button
     Friend WithEvents btnModificar As System.Windows.Forms.Button
 
+    ''' <summary>Names, places and adds a control, as the form designer would.</summary>
+    Private Shared Sub Colocar(contenedor As Control, control As Control, nombre As String, texto As String, x As Integer, y As Integer, ancho As Integer, alto As Integer)
+        control.Name = nombre
+        control.Text = texto
+        control.SetBounds(x, y, ancho, alto)
+        contenedor.Controls.Add(control)
+    End Sub
+
+    ''' <summary>An on-screen key in PanelTeclado: EscribirTeclado reads its Tag.</summary>
+    Private Function Tecla(nombre As String, texto As String, etiqueta As String, x As Integer, y As Integer, ancho As Integer) As Button
+        Dim boton As New Button
+        boton.Tag = etiqueta
+        boton.Font = New Font("Arial", 14, FontStyle.Bold)
+        Colocar(Me.PanelTeclado, boton, nombre, texto, x, y, ancho, 58)
+        Return boton
+    End Function
+
+    ''' <summary>A grid column bound to the cliente field of the same name.</summary>
+    Private Sub Columna(columna As DataGridViewColumn, nombre As String, titulo As String)
+        columna.Name = nombre
+        columna.DataPropertyName = nombre
+        columna.HeaderText = titulo
+        Me.grid_Clientes.Columns.Add(columna)
+    End Sub
+
     Private Sub inicializarFormulario()
+        Me.SuspendLayout()
+        Me.Name = "frmBuscarCliente"
+        Me.Text = "Buscar cliente"
+        Me.ClientSize = New Size(1000, 700)
+        Me.StartPosition = FormStartPosition.CenterScreen
+
+        ' Filter boxes: the on-screen keys type into the last of them that had focus.
+        Me.txtNombre = New TextBox
+        Me.txtApellidos = New TextBox
+        Me.txtTelefono = New TextBox
+        Me.txtEmail = New TextBox
+        Me.txtDni = New TextBox
+        Me.txtDir = New TextBox
+        Me.txtCPostal = New TextBox
+        Colocar(Me, Me.txtNombre, "txtNombre", "", 10, 12, 118, 30)
+        Colocar(Me, Me.txtApellidos, "txtApellidos", "", 133, 12, 118, 30)
+        Colocar(Me, Me.txtTelefono, "txtTelefono", "", 256, 12, 118, 30)
+        Colocar(Me, Me.txtEmail, "txtEmail", "", 379, 12, 118, 30)
+        Colocar(Me, Me.txtDni, "txtDni", "", 502, 12, 118, 30)
+        Colocar(Me, Me.txtDir, "txtDir", "", 625, 12, 118, 30)
+        Colocar(Me, Me.txtCPostal, "txtCPostal", "", 748, 12, 118, 30)
+
+        ' The clients found; the editar column shows a client's address below.
+        Me.grid_Clientes = New DataGridView
+        Me.grid_Clientes.AllowUserToAddRows = False
+        Me.grid_Clientes.AllowUserToDeleteRows = False
+        Me.grid_Clientes.ReadOnly = True
+        Me.grid_Clientes.RowHeadersVisible = False
+        Me.grid_Clientes.SelectionMode = DataGridViewSelectionMode.FullRowSelect
+        Me.grid_Clientes.RowTemplate.Height = 35
+        Dim editar As New DataGridViewButtonColumn
+        editar.Name = "editar"
+        editar.HeaderText = ""
+        editar.Text = "Editar"
+        editar.UseColumnTextForButtonValue = True
+        Me.grid_Clientes.Columns.Add(editar)
+        Me.codigo = New DataGridViewTextBoxColumn
+        Me.nomCli = New DataGridViewTextBoxColumn
+        Me.Telefono = New DataGridViewTextBoxColumn
+        Me.Movil = New DataGridViewTextBoxColumn
+        Me.Codigo_Postal = New DataGridViewTextBoxColumn
+        Me.cif = New DataGridViewTextBoxColumn
+        Me.E_mail = New DataGridViewTextBoxColumn
+        Me.Numero = New DataGridViewTextBoxColumn
+        Me.Piso = New DataGridViewTextBoxColumn
+        Me.Puerta = New DataGridViewTextBoxColumn
+        Me.Direccion = New DataGridViewTextBoxColumn
+        Me.Poblacion = New DataGridViewTextBoxColumn
+        Me.Provincia = New DataGridViewTextBoxColumn
+        ' Added in the order grid_Clientes_RowsAdded gives them, which Mono does not raise for bound rows.
+        Columna(Me.Codigo_Postal, "Codigo_Postal", "C. Postal")
+        Columna(Me.cif, "cif", "CIF")
+        Columna(Me.E_mail, "E_mail", "Correo")
+        Columna(Me.codigo, "codigo", "Código")
+        Columna(Me.nomCli, "nomCli", "Nombre")
+        Columna(Me.Telefono, "Telefono", "Teléfono")
+        Columna(Me.Movil, "Movil", "Móvil")
+        Columna(Me.Numero, "Numero", "Número")
+        Columna(Me.Piso, "Piso", "Piso")
+        Columna(Me.Puerta, "Puerta", "Puerta")
+        Columna(Me.Direccion, "Direccion", "Dirección")
+        Columna(Me.Poblacion, "Poblacion", "Población")
+        Columna(Me.Provincia, "Provincia", "Provincia")
+        Colocar(Me, Me.grid_Clientes, "grid_Clientes", "", 10, 50, 856, 260)
+
+        ' The address of the client whose editar cell was clicked.
+        Me.txtDireccion = New TextBox
+        Me.txtNumero = New TextBox
+        Me.txtPiso = New TextBox
+        Me.txtPuerta = New TextBox
+        Me.txtPoblacion = New TextBox
+        Me.txtProvincia = New TextBox
+        Me.lblInfoTelefono = New Label
+        Colocar(Me, Me.txtDireccion, "txtDireccion", "", 10, 318, 250, 30)
+        Colocar(Me, Me.txtNumero, "txtNumero", "", 265, 318, 60, 30)
+        Colocar(Me, Me.txtPiso, "txtPiso", "", 330, 318, 60, 30)
+        Colocar(Me, Me.txtPuerta, "txtPuerta", "", 395, 318, 60, 30)
+        Colocar(Me, Me.txtPoblacion, "txtPoblacion", "", 460, 318, 140, 30)
+        Colocar(Me, Me.txtProvincia, "txtProvincia", "", 605, 318, 140, 30)
+        Colocar(Me, Me.lblInfoTelefono, "lblInfoTelefono", "", 750, 322, 116, 26)
+
+        ' Commands.
+        Me.btnBuscar = New Button
+        Me.btnLimpiar = New Button
+        Me.btnNuevo = New Button
+        Me.btnModificar = New Button
+        Me.btnSalir = New Button
+        Colocar(Me, Me.btnBuscar, "btnBuscar", "Buscar", 878, 12, 112, 60)
+        Colocar(Me, Me.btnLimpiar, "btnLimpiar", "Limpiar", 878, 80, 112, 60)
+        Colocar(Me, Me.btnNuevo, "btnNuevo", "Nuevo", 878, 148, 112, 60)
+        Colocar(Me, Me.btnModificar, "btnModificar", "Modificar", 878, 216, 112, 60)
+        Colocar(Me, Me.btnSalir, "btnSalir", "Salir", 878, 630, 112, 60)
+
+        ' The on-screen keyboard.
+        Me.PanelTeclado = New Panel
+        Colocar(Me, Me.PanelTeclado, "PanelTeclado", "", 10, 360, 856, 330)
+        Me.bt_1 = Tecla("bt_1", "1", "1", 8, 8, 70)
+        Me.bt_2 = Tecla("bt_2", "2", "2", 84, 8, 70)
+        Me.bt_3 = Tecla("bt_3", "3", "3", 160, 8, 70)
+        Me.bt_4 = Tecla("bt_4", "4", "4", 236, 8, 70)
+        Me.bt_5 = Tecla("bt_5", "5", "5", 312, 8, 70)
+        Me.bt_6 = Tecla("bt_6", "6", "6", 388, 8, 70)
+        Me.bt_7 = Tecla("bt_7", "7", "7", 464, 8, 70)
+        Me.bt_8 = Tecla("bt_8", "8", "8", 540, 8, 70)
+        Me.bt_9 = Tecla("bt_9", "9", "9", 616, 8, 70)
+        Me.bt_0 = Tecla("bt_0", "0", "0", 692, 8, 70)
+        Me.bt_ce = Tecla("bt_ce", "←", "Borrar", 768, 8, 70)
+        Me.Button2 = Tecla("Button2", "Q", "Q", 28, 72, 70)
+        Me.Button5 = Tecla("Button5", "W", "W", 104, 72, 70)
+        Me.Button6 = Tecla("Button6", "E", "E", 180, 72, 70)
+        Me.Button7 = Tecla("Button7", "R", "R", 256, 72, 70)
+        Me.Button8 = Tecla("Button8", "T", "T", 332, 72, 70)
+        Me.Button9 = Tecla("Button9", "Y", "Y", 408, 72, 70)
+        Me.Button10 = Tecla("Button10", "U", "U", 484, 72, 70)
+        Me.Button11 = Tecla("Button11", "I", "I", 560, 72, 70)
+        Me.Button12 = Tecla("Button12", "O", "O", 636, 72, 70)
+        Me.Button13 = Tecla("Button13", "P", "P", 712, 72, 70)
+        Me.Button14 = Tecla("Button14", "A", "A", 48, 136, 70)
+        Me.Button15 = Tecla("Button15", "S", "S", 124, 136, 70)
+        Me.Button16 = Tecla("Button16", "D", "D", 200, 136, 70)
+        Me.Button17 = Tecla("Button17", "F", "F", 276, 136, 70)
+        Me.Button18 = Tecla("Button18", "G", "G", 352, 136, 70)
+        Me.Button19 = Tecla("Button19", "H", "H", 428, 136, 70)
+        Me.Button20 = Tecla("Button20", "J", "J", 504, 136, 70)
+        Me.Button21 = Tecla("Button21", "K", "K", 580, 136, 70)
+        Me.Button22 = Tecla("Button22", "L", "L", 656, 136, 70)
+        Me.Button23 = Tecla("Button23", "Ñ", "Ñ", 732, 136, 70)
+        Me.Button24 = Tecla("Button24", "Z", "Z", 68, 200, 70)
+        Me.Button25 = Tecla("Button25", "X", "X", 144, 200, 70)
+        Me.Button26 = Tecla("Button26", "C", "C", 220, 200, 70)
+        Me.Button27 = Tecla("Button27", "V", "V", 296, 200, 70)
+        Me.Button28 = Tecla("Button28", "B", "B", 372, 200, 70)
+        Me.Button29 = Tecla("Button29", "N", "N", 448, 200, 70)
+        Me.Button30 = Tecla("Button30", "M", "M", 524, 200, 70)
+        Me.Button31 = Tecla("Button31", ",", ",", 600, 200, 70)
+        Me.Button32 = Tecla("Button32", ".", ".", 676, 200, 70)
+        Me.Button33 = Tecla("Button33", "-", "-", 752, 200, 70)
+        Me.Button34 = Tecla("Button34", "@", "@", 68, 264, 70)
+        Me.Button35 = Tecla("Button35", "_", "_", 144, 264, 70)
+        Me.Button36 = Tecla("Button36", "Espacio", "/", 220, 264, 298)
+        Me.ResumeLayout(False)
     End Sub
 End Class
