@@ -93,7 +93,7 @@ Partial Public Class frmBuscarCliente
 
                     Select Case txtBox.Name
                         Case "txtEmail"
-                            strKeyAscii = rtnComprobaciones.textoNumerico(objeto.Tag, txtBox, 2)
+                            strKeyAscii = obj_Comprobaciones.textoNumerico(objeto.Tag, txtBox, 2)
                     End Select
 
                     cKeyAscii = Asc(strKeyAscii)
@@ -180,10 +180,10 @@ Partial Public Class frmBuscarCliente
         codigoInsertado = conexion.GrabacionBD("Insert into cliente (codigo_cliente) values(0)")
 
         nuevoCliente = New Clientes.frmPrincipal(
-            cncBaseDatos,
-            rutaGeneral,
-            TipoBaseDatos,
-            tipoConexionBD
+            cnSup,
+            disco,
+            procesador,
+            idiomaFormulario
             )
 
         dialogoModal = nuevoCliente.ShowDialog()
@@ -328,19 +328,18 @@ Partial Public Class frmBuscarCliente
         ' into the last of these seven boxes that had focus, even after focus has moved to the key
         ' itself.
         txtBox = sender
-        txtBox.BackColor = rtnTextBox.ObtenerColor_Foco
+        txtBox.BackColor = Colores.ObtenerColor_Foco
     End Sub
     Private Sub txtFecha_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTelefono.LostFocus, txtDni.LostFocus, txtNombre.LostFocus, txtApellidos.LostFocus, txtDir.LostFocus, txtCPostal.LostFocus, txtEmail.LostFocus
         Dim texto As TextBox
         texto = sender
 
-        texto.BackColor = rtnTextBox.ObtenercolorTextBox
+        texto.BackColor = Colores.ObtenercolorTextBox
     End Sub
 
     Private Sub frmBuscarCliente_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' Every query here goes through conexion, so cncBaseDatos must be set before the form
-        ' loads.
-        conexion = New ConexionNet(cncBaseDatos)
+        ' Every query here goes through conexion, built on the caller's connection.
+        conexion = New ConexionNet(cnSup)
         ' This also makes txtTelefono the first target of the on-screen keyboard.
         Me.txtTelefono.Focus()
     End Sub
@@ -357,10 +356,10 @@ Partial Public Class frmBuscarCliente
             rtnGrabacion = conexion.GrabacionBD("Update Reservas set CodigoCliente = " & intCodigoCliente & " Where Codigo = ")
 
             nuevoCliente = New Clientes.frmPrincipal(
-                cncBaseDatos,
-                rutaGeneral,
-                TipoBaseDatos,
-                tipoConexionBD
+                cnSup,
+                disco,
+                procesador,
+                idiomaFormulario
                 )
 
             rtnDialogo = nuevoCliente.ShowDialog()
