@@ -81,7 +81,7 @@ Partial Public Class frmBuscarCliente
                 ' Keys only ever append or remove at the end, so the caret is kept there.
                 txtBox.SelectionStart = txtBox.Text.Length
 
-                If objeto.Tag.Length > 1 Then
+                If objeto.Tag.Length > 1 Or objeto.Tag = "/" Then
                     If objeto.Tag = "Borrar" Then
                         cKeyAscii = 8
                     ElseIf objeto.Tag = "/" Then
