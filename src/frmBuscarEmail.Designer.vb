@@ -57,6 +57,164 @@ Partial Class frmBuscarEmail
     Friend WithEvents Button35 As Button
     Friend WithEvents Button36 As Button
 
+    ''' <summary>Names, places and adds a control, as the form designer would.</summary>
+    Private Shared Sub Colocar(contenedor As Control, control As Control, nombre As String, texto As String, x As Integer, y As Integer, ancho As Integer, alto As Integer)
+        control.Name = nombre
+        control.Text = texto
+        control.SetBounds(x, y, ancho, alto)
+        contenedor.Controls.Add(control)
+    End Sub
+
+    ''' <summary>An on-screen key in Panel2: EscribirTeclado types its one-character Tag (ChrW(8) deletes).</summary>
+    Private Function Tecla(nombre As String, texto As String, etiqueta As String, x As Integer, y As Integer, ancho As Integer) As Button
+        Dim boton As New Button
+        boton.Tag = etiqueta
+        boton.Font = New Font("Arial", 14, FontStyle.Bold)
+        Colocar(Me.Panel2, boton, nombre, texto, x, y, ancho, 60)
+        Return boton
+    End Function
+
+    ''' <summary>A grid column bound to the cliente field of the same name.</summary>
+    Private Sub Columna(columna As DataGridViewColumn, nombre As String, titulo As String)
+        columna.Name = nombre
+        columna.DataPropertyName = nombre
+        columna.HeaderText = titulo
+        Me.grid_Clientes.Columns.Add(columna)
+    End Sub
+
     Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        Me.Name = "frmBuscarEmail"
+        Me.Text = "Correo del cliente"
+        Me.ClientSize = New Size(1000, 700)
+        Me.StartPosition = FormStartPosition.CenterScreen
+        Me.tmrIdiomas = New Timer
+
+        ' The address, its search and the commands.
+        Me.Label6 = New Label
+        Me.Label5 = New Label
+        Me.txtCorreo = New TextBox
+        Me.picCorreo = New PictureBox
+        Me.btnAceptar = New Button
+        Me.bt_salir = New Button
+        Colocar(Me, Me.Label6, "Label6", "La dirección de correo de la reserva no es válida: escriba otra o busque el cliente con la lupa.", 10, 10, 860, 26)
+        Colocar(Me, Me.Label5, "Label5", "Correo electrónico", 10, 50, 160, 26)
+        Colocar(Me, Me.txtCorreo, "txtCorreo", "", 175, 46, 510, 30)
+        Me.txtCorreo.Font = New Font("Arial", 14)
+        Colocar(Me, Me.picCorreo, "picCorreo", "", 695, 40, 44, 44)
+        ' A magnifying glass.
+        Dim lupa As New Bitmap(44, 44)
+        Using dibujo As Graphics = Graphics.FromImage(lupa), lapiz As New Pen(Color.DimGray, 4)
+            dibujo.DrawEllipse(lapiz, 6, 6, 22, 22)
+            dibujo.DrawLine(lapiz, 25, 25, 38, 38)
+        End Using
+        Me.picCorreo.Image = lupa
+        Me.picCorreo.Cursor = Cursors.Hand
+        Colocar(Me, Me.btnAceptar, "btnAceptar", "Aceptar", 760, 40, 110, 50)
+        Colocar(Me, Me.bt_salir, "bt_salir", "Salir", 880, 40, 110, 50)
+
+        ' The clients whose e-mail holds the typed text.
+        Me.grid_Clientes = New DataGridView
+        Me.grid_Clientes.AllowUserToAddRows = False
+        Me.grid_Clientes.AllowUserToDeleteRows = False
+        Me.grid_Clientes.ReadOnly = True
+        Me.grid_Clientes.RowHeadersVisible = False
+        Me.grid_Clientes.SelectionMode = DataGridViewSelectionMode.FullRowSelect
+        Me.grid_Clientes.RowTemplate.Height = 35
+        Me.codigo = New DataGridViewTextBoxColumn
+        Me.E_mail = New DataGridViewTextBoxColumn
+        Me.nomCli = New DataGridViewTextBoxColumn
+        Me.Telefono = New DataGridViewTextBoxColumn
+        Me.Movil = New DataGridViewTextBoxColumn
+        Me.Codigo_Postal = New DataGridViewTextBoxColumn
+        Me.cif = New DataGridViewTextBoxColumn
+        Me.Direccion = New DataGridViewTextBoxColumn
+        Me.Piso = New DataGridViewTextBoxColumn
+        Me.Puerta = New DataGridViewTextBoxColumn
+        Me.Poblacion = New DataGridViewTextBoxColumn
+        Me.Provincia = New DataGridViewTextBoxColumn
+        Columna(Me.codigo, "codigo", "Código")
+        Columna(Me.E_mail, "E_mail", "Correo")
+        Columna(Me.nomCli, "nomCli", "Nombre")
+        Columna(Me.Telefono, "Telefono", "Teléfono")
+        Columna(Me.Movil, "Movil", "Móvil")
+        Columna(Me.Codigo_Postal, "Codigo_Postal", "C. Postal")
+        Columna(Me.cif, "cif", "CIF")
+        Columna(Me.Direccion, "Direccion", "Dirección")
+        Columna(Me.Piso, "Piso", "Piso")
+        Columna(Me.Puerta, "Puerta", "Puerta")
+        Columna(Me.Poblacion, "Poblacion", "Población")
+        Columna(Me.Provincia, "Provincia", "Provincia")
+        Me.E_mail.Width = 220
+        Colocar(Me, Me.grid_Clientes, "grid_Clientes", "", 10, 96, 980, 250)
+
+        ' The on-screen keyboard.
+        Me.Panel2 = New Panel
+        Colocar(Me, Me.Panel2, "Panel2", "", 10, 356, 980, 336)
+        Me.bt_1 = Tecla("bt_1", "1", "1", 6, 6, 68)
+        Me.bt_2 = Tecla("bt_2", "2", "2", 79, 6, 68)
+        Me.bt_3 = Tecla("bt_3", "3", "3", 152, 6, 68)
+        Me.bt_4 = Tecla("bt_4", "4", "4", 225, 6, 68)
+        Me.bt_5 = Tecla("bt_5", "5", "5", 298, 6, 68)
+        Me.bt_6 = Tecla("bt_6", "6", "6", 371, 6, 68)
+        Me.bt_7 = Tecla("bt_7", "7", "7", 444, 6, 68)
+        Me.bt_8 = Tecla("bt_8", "8", "8", 517, 6, 68)
+        Me.bt_9 = Tecla("bt_9", "9", "9", 590, 6, 68)
+        Me.bt_0 = Tecla("bt_0", "0", "0", 663, 6, 68)
+        Me.bt_ce = Tecla("bt_ce", "←", ChrW(8), 736, 6, 68)
+        Me.Button76 = Tecla("Button76", "(", "(", 809, 6, 68)
+        Me.Button77 = Tecla("Button77", ")", ")", 882, 6, 68)
+        Me.Button2 = Tecla("Button2", "q", "q", 6, 72, 68)
+        Me.Button5 = Tecla("Button5", "w", "w", 79, 72, 68)
+        Me.Button6 = Tecla("Button6", "e", "e", 152, 72, 68)
+        Me.Button7 = Tecla("Button7", "r", "r", 225, 72, 68)
+        Me.Button8 = Tecla("Button8", "t", "t", 298, 72, 68)
+        Me.Button9 = Tecla("Button9", "y", "y", 371, 72, 68)
+        Me.Button10 = Tecla("Button10", "u", "u", 444, 72, 68)
+        Me.Button11 = Tecla("Button11", "i", "i", 517, 72, 68)
+        Me.Button12 = Tecla("Button12", "o", "o", 590, 72, 68)
+        Me.Button13 = Tecla("Button13", "p", "p", 663, 72, 68)
+        Me.Button31 = Tecla("Button31", "@", "@", 736, 72, 68)
+        Me.Button32 = Tecla("Button32", ".", ".", 809, 72, 68)
+        Me.Button33 = Tecla("Button33", "-", "-", 882, 72, 68)
+        Me.Button14 = Tecla("Button14", "a", "a", 6, 138, 68)
+        Me.Button15 = Tecla("Button15", "s", "s", 79, 138, 68)
+        Me.Button16 = Tecla("Button16", "d", "d", 152, 138, 68)
+        Me.Button17 = Tecla("Button17", "f", "f", 225, 138, 68)
+        Me.Button18 = Tecla("Button18", "g", "g", 298, 138, 68)
+        Me.Button19 = Tecla("Button19", "h", "h", 371, 138, 68)
+        Me.Button20 = Tecla("Button20", "j", "j", 444, 138, 68)
+        Me.Button21 = Tecla("Button21", "k", "k", 517, 138, 68)
+        Me.Button22 = Tecla("Button22", "l", "l", 590, 138, 68)
+        Me.Button23 = Tecla("Button23", "ñ", "ñ", 663, 138, 68)
+        Me.Button34 = Tecla("Button34", "_", "_", 736, 138, 68)
+        Me.Button36 = Tecla("Button36", "!", "!", 809, 138, 68)
+        Me.Button58 = Tecla("Button58", "#", "#", 882, 138, 68)
+        Me.Button24 = Tecla("Button24", "z", "z", 6, 204, 68)
+        Me.Button25 = Tecla("Button25", "x", "x", 79, 204, 68)
+        Me.Button26 = Tecla("Button26", "c", "c", 152, 204, 68)
+        Me.Button27 = Tecla("Button27", "v", "v", 225, 204, 68)
+        Me.Button28 = Tecla("Button28", "b", "b", 298, 204, 68)
+        Me.Button29 = Tecla("Button29", "n", "n", 371, 204, 68)
+        Me.Button30 = Tecla("Button30", "m", "m", 444, 204, 68)
+        Me.Button59 = Tecla("Button59", "$", "$", 517, 204, 68)
+        Me.Button60 = Tecla("Button60", "%", "%", 590, 204, 68)
+        Me.Button61 = Tecla("Button61", "&&", "&", 663, 204, 68)
+        Me.Button62 = Tecla("Button62", "'", "'", 736, 204, 68)
+        Me.Button63 = Tecla("Button63", "*", "*", 809, 204, 68)
+        Me.Button64 = Tecla("Button64", "+", "+", 882, 204, 68)
+        Me.Button35 = Tecla("Button35", "Espacio", " ", 6, 270, 141)
+        Me.Button65 = Tecla("Button65", "/", "/", 152, 270, 68)
+        Me.Button66 = Tecla("Button66", "=", "=", 225, 270, 68)
+        Me.Button67 = Tecla("Button67", "?", "?", 298, 270, 68)
+        Me.Button68 = Tecla("Button68", "^", "^", 371, 270, 68)
+        Me.Button69 = Tecla("Button69", "`", "`", 444, 270, 68)
+        Me.Button70 = Tecla("Button70", "{", "{", 517, 270, 68)
+        Me.Button71 = Tecla("Button71", "|", "|", 590, 270, 68)
+        Me.Button72 = Tecla("Button72", "}", "}", 663, 270, 68)
+        Me.Button73 = Tecla("Button73", "~", "~", 736, 270, 68)
+        Me.Button74 = Tecla("Button74", ",", ",", 809, 270, 68)
+        Me.Button75 = Tecla("Button75", ";", ";", 882, 270, 68)
+        Me.ResumeLayout(False)
     End Sub
 End Class
