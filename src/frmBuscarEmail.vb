@@ -50,12 +50,14 @@ Partial Public Class frmBuscarEmail
     Private objTextoActivo As TextBox
     Private fTexto As UtilidadesNet.Cadenas.ZonaHoraria
     Private disco, proc, idioma As String
+    Private Colores As UtilidadesNet.ColorearNet
 
     Public Sub New(conexion As System.Data.OleDb.OleDbConnection, disco As String, proc As String, idioma As String)
         con_1 = conexion
         Me.disco = disco
         Me.proc = proc
         Me.idioma = idioma
+        Colores = New UtilidadesNet.ColorearNet(con_1, disco, proc, System.Reflection.Assembly.GetExecutingAssembly().GetName().Name & "." & Me.GetType().ToString())
         InitializeComponent()
     End Sub
 
@@ -88,7 +90,7 @@ Partial Public Class frmBuscarEmail
         End Get
     End Property
 
-    Private Sub FrmCorreoOferta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrmCorreoOferta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The connection must exist before pantallaPrincipal runs its query.
         cnn = New UtilidadesNet.ConexionNet(con_1)
         pantallaPrincipal()
@@ -185,7 +187,10 @@ Button27.Click, bt_4.Click, Button28.Click, bt_1.Click, Button29.Click, bt_2.Cli
 Button31.Click, bt_7.Click, Button32.Click, bt_0.Click, Button33.Click, bt_ce.Click, Button12.Click, Button11.Click, _
 Button13.Click, Button10.Click, Button14.Click, Button9.Click, Button15.Click, Button8.Click, Button16.Click, Button7.Click, _
 Button17.Click, Button6.Click, Button5.Click, Button2.Click, Button20.Click, Button21.Click, Button22.Click, Button34.Click, _
-Button35.Click, Button36.Click, Button18.Click, Button19.Click
+Button35.Click, Button36.Click, Button18.Click, Button19.Click, _
+Button58.Click, Button59.Click, Button60.Click, Button61.Click, Button62.Click, Button63.Click, Button64.Click, Button65.Click, _
+Button66.Click, Button67.Click, Button68.Click, Button69.Click, Button70.Click, Button71.Click, Button72.Click, Button73.Click, _
+Button74.Click, Button75.Click, Button76.Click, Button77.Click
         EscribirTeclado(sender)
     End Sub
 
@@ -225,6 +230,36 @@ Button35.Click, Button36.Click, Button18.Click, Button19.Click
         Else
             Dim respuesta As MsgBoxResult = MsgBox("Tiene que introducir una dirección de correo ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Aviso")
 
+        End If
+    End Sub
+
+    Private Sub bt_salir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_salir.Click
+        Me.DialogResult = DialogResult.Cancel
+        Me.Close()
+    End Sub
+
+    Private Sub txtCorreo_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCorreo.GotFocus
+        ' The on-screen keys type into this box from now on.
+        objTextoActivo = txtCorreo
+        txtCorreo.BackColor = Colores.ObtenerColor_Foco
+    End Sub
+
+    Private Sub txtCorreo_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCorreo.LostFocus
+        txtCorreo.BackColor = Colores.ObtenercolorTextBox
+    End Sub
+
+    ''' <summary>
+    ''' Lists the clients whose e-mail holds the typed text.
+    ''' </summary>
+    Private Sub picCorreo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picCorreo.Click
+        grid_Clientes.DataSource = cnn.ConsultaBD_DataTable("SELECT * FROM cliente WHERE instr(1, E_mail, ?) > 0", txtCorreo.Text)
+    End Sub
+
+    Private Sub grid_Clientes_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles grid_Clientes.CellClick
+        ' The header row has index -1 and is ignored.
+        If e.RowIndex > -1 Then
+            txtCorreo.Text = grid_Clientes.Rows(e.RowIndex).Cells("E_mail").Value.ToString
+            codigoCliente = grid_Clientes.Rows(e.RowIndex).Cells("codigo").Value
         End If
     End Sub
 
