@@ -85,6 +85,43 @@ Public Class PrincipalTests
         principal.Close()
     End Sub
 
+    ''' <summary>Answers the reservation dialog by filling its boxes and accepting; any other dialog with OK.</summary>
+    Private Shared Function Reservar(dialogo As Form) As DialogResult
+        Dim nueva = TryCast(dialogo, frmNuevaReserva)
+        If nueva IsNot Nothing Then
+            nueva.txtNroComensales.Text = "3"
+            nueva.txtNombre.Text = "Ana Ruiz"
+            nueva.txtTelefono.Text = "611222333"
+            nueva.btnAceptar.PerformClick()
+        End If
+        Return DialogResult.OK
+    End Function
+
+    <Fact>
+    Sub CeldaLibre_ReservaElDiaElegidoYLaPoneEnSuCelda()
+        Dim principal = Abrir()
+        Dim manana = Date.Today.AddDays(1)
+        principal.SelFecha.SetDate(manana)
+        Dim dialogos = Responder(Sub() Tocar(principal, "20:00", 1), AddressOf Reservar)
+        Assert.Single(dialogos.OfType(Of frmNuevaReserva))
+        Assert.Equal("Ana Ruiz", principal.gridDetalles.Rows(Fila(principal, "20:00")).Cells(1).Value)
+        Assert.Equal({manana, #12/30/1899 8:00:00 PM#, 2L, 6L}, datos.ConsultaBD_DataTable("select fecha, hora, codsalon, mesa from reservas where nombre='Ana Ruiz'").Rows(0).ItemArray)
+        principal.Close()
+    End Sub
+
+    <Fact>
+    Sub DobleClic_EditaLaReservaDeLaCelda()
+        Dim principal = Abrir()
+        Tocar(principal, "14:00", 0)
+        Dim dialogos = Responder(Sub() Lanzar(principal.gridDetalles, "OnDoubleClick", EventArgs.Empty), AddressOf Reservar)
+        Assert.Single(dialogos.OfType(Of frmNuevaReserva))
+        Assert.Equal("Ana Ruiz", Valor(datos, "select nombre from reservas where codigo=1"))
+        Assert.Equal(4L, Valor(datos, "select count(*) from reservas"))
+        Assert.Equal("Ana Ruiz", principal.gridDetalles.Rows(Fila(principal, "14:00")).Cells(0).Value)
+        Assert.False(principal.fr_lupa.Visible)
+        principal.Close()
+    End Sub
+
     <Fact>
     Sub Lupa_AbreSobreUnaReservaYSeCierra()
         Dim principal = Abrir()
@@ -185,6 +222,22 @@ Public Class PrincipalTests
         principal.cmdVerLista.PerformClick()
         Dim dialogos = Responder(Sub() Lanzar(principal.gridCitas, "OnCellClick", New DataGridViewCellEventArgs(principal.gridCitas.Columns("colMensaje").Index, 1)), Function(d) DialogResult.OK)
         Assert.StartsWith("600333444", TextoDe(dialogos.OfType(Of EnvioMensajes.frmMensaje).Single()))
+        principal.Close()
+    End Sub
+
+    <Fact>
+    Sub ListaDelDia_ColumnaCorreoSinDireccionValidaPideLaDireccion()
+        Dim principal = Abrir()
+        principal.cmdVerLista.PerformClick()
+        Dim dialogos = Responder(Sub() Lanzar(principal.gridCitas, "OnCellClick", New DataGridViewCellEventArgs(principal.gridCitas.Columns("colCorreo").Index, 0)),
+                                 Function(d)
+                                     Dim buscar = CType(d, frmBuscarEmail)
+                                     buscar.txtCorreo.Text = "nueva@correo.example"
+                                     buscar.btnAceptar.PerformClick()
+                                     Return DialogResult.OK
+                                 End Function)
+        Assert.IsType(Of frmBuscarEmail)(dialogos.Single())
+        Assert.Equal(1L, Valor(datos, "select count(*) from correo where mail_direccion='nueva@correo.example'"))
         principal.Close()
     End Sub
 
