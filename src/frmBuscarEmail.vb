@@ -49,14 +49,10 @@ Partial Public Class frmBuscarEmail
     ' The text box that the on-screen keys type into.
     Private objTextoActivo As TextBox
     Private fTexto As UtilidadesNet.Cadenas.ZonaHoraria
-    Private disco, proc, idioma As String
     Private Colores As UtilidadesNet.ColorearNet
 
     Public Sub New(conexion As System.Data.OleDb.OleDbConnection, disco As String, proc As String, idioma As String)
         con_1 = conexion
-        Me.disco = disco
-        Me.proc = proc
-        Me.idioma = idioma
         Colores = New UtilidadesNet.ColorearNet(con_1, disco, proc, System.Reflection.Assembly.GetExecutingAssembly().GetName().Name & "." & Me.GetType().ToString())
         InitializeComponent()
     End Sub

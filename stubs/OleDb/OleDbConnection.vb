@@ -10,7 +10,6 @@ Imports Mono.Data.Sqlite
 Namespace Global.System.Data.OleDb
 
     Public Class OleDbConnection
-        Implements IDisposable
 
         Public Property ConnectionString As String
         Friend Sqlite As SqliteConnection
@@ -62,10 +61,6 @@ Namespace Global.System.Data.OleDb
         Public Sub Close()
             If Sqlite IsNot Nothing Then Sqlite.Dispose()
             Sqlite = Nothing
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
         End Sub
 
         ''' <summary>A command for a Jet statement, on this connection (opened if it is closed).</summary>
