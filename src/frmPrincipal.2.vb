@@ -309,7 +309,7 @@ Partial Public Class frmPrincipal
                 numreserva & MensajesResx.Texto14897, MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
         If resultadoBorrado = MsgBoxResult.Yes Then
             ' The row is deleted in the database before any animation starts. The grid still shows
-            ' the booking until CargarReservas runs at the end of the tmrBasura movement.
+            ' the booking until CargarReservas runs once the panel has reached the bin (tmrEsperaBorrar).
             borrarReserva(gridDetalles.Rows(filaOculta).Cells(columnaOculta).Tag.ToString)
             fr_borrando.Size = _tmgReserva
             fr_borrando.BringToFront()

@@ -125,7 +125,7 @@ Partial Public Class frmPrincipal
     End Sub
 
     Private Sub cmdDiaSiguiente_Click(sender As Object, e As EventArgs) Handles cmdDiaSiguiente.Click
-        ' fechaFin is the day shown in the appointment list, and each click moves it by one day.
+        ' The selected day is the one the appointment list shows, and each click moves it by one day.
         _fecha_Selecionada = _fecha_Selecionada.AddDays(1)
         lblFechaLista.Text = _fecha_Selecionada.ToShortDateString()
         ListarListasReserva()
