@@ -56,31 +56,6 @@ Partial Class frmBuscarCliente
     Friend WithEvents btnLimpiar As System.Windows.Forms.Button
     Friend WithEvents btnModificar As System.Windows.Forms.Button
 
-    ''' <summary>Names, places and adds a control, as the form designer would.</summary>
-    Private Shared Sub Colocar(contenedor As Control, control As Control, nombre As String, texto As String, x As Integer, y As Integer, ancho As Integer, alto As Integer)
-        control.Name = nombre
-        control.Text = texto
-        control.SetBounds(x, y, ancho, alto)
-        contenedor.Controls.Add(control)
-    End Sub
-
-    ''' <summary>An on-screen key in PanelTeclado: EscribirTeclado reads its Tag.</summary>
-    Private Function Tecla(nombre As String, texto As String, etiqueta As String, x As Integer, y As Integer, ancho As Integer) As Button
-        Dim boton As New Button
-        boton.Tag = etiqueta
-        boton.Font = New Font("Arial", 14, FontStyle.Bold)
-        Colocar(Me.PanelTeclado, boton, nombre, texto, x, y, ancho, 58)
-        Return boton
-    End Function
-
-    ''' <summary>A grid column bound to the cliente field of the same name.</summary>
-    Private Sub Columna(columna As DataGridViewColumn, nombre As String, titulo As String)
-        columna.Name = nombre
-        columna.DataPropertyName = nombre
-        columna.HeaderText = titulo
-        Me.grid_Clientes.Columns.Add(columna)
-    End Sub
-
     Private Sub inicializarFormulario()
         Me.SuspendLayout()
         Me.Name = "frmBuscarCliente"
@@ -132,19 +107,19 @@ Partial Class frmBuscarCliente
         Me.Poblacion = New DataGridViewTextBoxColumn
         Me.Provincia = New DataGridViewTextBoxColumn
         ' Added in the order grid_Clientes_RowsAdded gives them, which Mono does not raise for bound rows.
-        Columna(Me.Codigo_Postal, "Codigo_Postal", "C. Postal")
-        Columna(Me.cif, "cif", "CIF")
-        Columna(Me.E_mail, "E_mail", "Correo")
-        Columna(Me.codigo, "codigo", "Código")
-        Columna(Me.nomCli, "nomCli", "Nombre")
-        Columna(Me.Telefono, "Telefono", "Teléfono")
-        Columna(Me.Movil, "Movil", "Móvil")
-        Columna(Me.Numero, "Numero", "Número")
-        Columna(Me.Piso, "Piso", "Piso")
-        Columna(Me.Puerta, "Puerta", "Puerta")
-        Columna(Me.Direccion, "Direccion", "Dirección")
-        Columna(Me.Poblacion, "Poblacion", "Población")
-        Columna(Me.Provincia, "Provincia", "Provincia")
+        Columna(Me.grid_Clientes, Me.Codigo_Postal, "Codigo_Postal", "C. Postal")
+        Columna(Me.grid_Clientes, Me.cif, "cif", "CIF")
+        Columna(Me.grid_Clientes, Me.E_mail, "E_mail", "Correo")
+        Columna(Me.grid_Clientes, Me.codigo, "codigo", "Código")
+        Columna(Me.grid_Clientes, Me.nomCli, "nomCli", "Nombre")
+        Columna(Me.grid_Clientes, Me.Telefono, "Telefono", "Teléfono")
+        Columna(Me.grid_Clientes, Me.Movil, "Movil", "Móvil")
+        Columna(Me.grid_Clientes, Me.Numero, "Numero", "Número")
+        Columna(Me.grid_Clientes, Me.Piso, "Piso", "Piso")
+        Columna(Me.grid_Clientes, Me.Puerta, "Puerta", "Puerta")
+        Columna(Me.grid_Clientes, Me.Direccion, "Direccion", "Dirección")
+        Columna(Me.grid_Clientes, Me.Poblacion, "Poblacion", "Población")
+        Columna(Me.grid_Clientes, Me.Provincia, "Provincia", "Provincia")
         Colocar(Me, Me.grid_Clientes, "grid_Clientes", "", 10, 50, 856, 260)
 
         ' The address of the client whose editar cell was clicked.
@@ -178,50 +153,50 @@ Partial Class frmBuscarCliente
         ' The on-screen keyboard.
         Me.PanelTeclado = New Panel
         Colocar(Me, Me.PanelTeclado, "PanelTeclado", "", 10, 360, 856, 330)
-        Me.bt_1 = Tecla("bt_1", "1", "1", 8, 8, 70)
-        Me.bt_2 = Tecla("bt_2", "2", "2", 84, 8, 70)
-        Me.bt_3 = Tecla("bt_3", "3", "3", 160, 8, 70)
-        Me.bt_4 = Tecla("bt_4", "4", "4", 236, 8, 70)
-        Me.bt_5 = Tecla("bt_5", "5", "5", 312, 8, 70)
-        Me.bt_6 = Tecla("bt_6", "6", "6", 388, 8, 70)
-        Me.bt_7 = Tecla("bt_7", "7", "7", 464, 8, 70)
-        Me.bt_8 = Tecla("bt_8", "8", "8", 540, 8, 70)
-        Me.bt_9 = Tecla("bt_9", "9", "9", 616, 8, 70)
-        Me.bt_0 = Tecla("bt_0", "0", "0", 692, 8, 70)
-        Me.bt_ce = Tecla("bt_ce", "←", "Borrar", 768, 8, 70)
-        Me.Button2 = Tecla("Button2", "Q", "Q", 28, 72, 70)
-        Me.Button5 = Tecla("Button5", "W", "W", 104, 72, 70)
-        Me.Button6 = Tecla("Button6", "E", "E", 180, 72, 70)
-        Me.Button7 = Tecla("Button7", "R", "R", 256, 72, 70)
-        Me.Button8 = Tecla("Button8", "T", "T", 332, 72, 70)
-        Me.Button9 = Tecla("Button9", "Y", "Y", 408, 72, 70)
-        Me.Button10 = Tecla("Button10", "U", "U", 484, 72, 70)
-        Me.Button11 = Tecla("Button11", "I", "I", 560, 72, 70)
-        Me.Button12 = Tecla("Button12", "O", "O", 636, 72, 70)
-        Me.Button13 = Tecla("Button13", "P", "P", 712, 72, 70)
-        Me.Button14 = Tecla("Button14", "A", "A", 48, 136, 70)
-        Me.Button15 = Tecla("Button15", "S", "S", 124, 136, 70)
-        Me.Button16 = Tecla("Button16", "D", "D", 200, 136, 70)
-        Me.Button17 = Tecla("Button17", "F", "F", 276, 136, 70)
-        Me.Button18 = Tecla("Button18", "G", "G", 352, 136, 70)
-        Me.Button19 = Tecla("Button19", "H", "H", 428, 136, 70)
-        Me.Button20 = Tecla("Button20", "J", "J", 504, 136, 70)
-        Me.Button21 = Tecla("Button21", "K", "K", 580, 136, 70)
-        Me.Button22 = Tecla("Button22", "L", "L", 656, 136, 70)
-        Me.Button23 = Tecla("Button23", "Ñ", "Ñ", 732, 136, 70)
-        Me.Button24 = Tecla("Button24", "Z", "Z", 68, 200, 70)
-        Me.Button25 = Tecla("Button25", "X", "X", 144, 200, 70)
-        Me.Button26 = Tecla("Button26", "C", "C", 220, 200, 70)
-        Me.Button27 = Tecla("Button27", "V", "V", 296, 200, 70)
-        Me.Button28 = Tecla("Button28", "B", "B", 372, 200, 70)
-        Me.Button29 = Tecla("Button29", "N", "N", 448, 200, 70)
-        Me.Button30 = Tecla("Button30", "M", "M", 524, 200, 70)
-        Me.Button31 = Tecla("Button31", ",", ",", 600, 200, 70)
-        Me.Button32 = Tecla("Button32", ".", ".", 676, 200, 70)
-        Me.Button33 = Tecla("Button33", "-", "-", 752, 200, 70)
-        Me.Button34 = Tecla("Button34", "@", "@", 68, 264, 70)
-        Me.Button35 = Tecla("Button35", "_", "_", 144, 264, 70)
-        Me.Button36 = Tecla("Button36", "Espacio", "/", 220, 264, 298)
+        Me.bt_1 = Tecla(Me.PanelTeclado, "bt_1", "1", "1", 8, 8, 70, 58)
+        Me.bt_2 = Tecla(Me.PanelTeclado, "bt_2", "2", "2", 84, 8, 70, 58)
+        Me.bt_3 = Tecla(Me.PanelTeclado, "bt_3", "3", "3", 160, 8, 70, 58)
+        Me.bt_4 = Tecla(Me.PanelTeclado, "bt_4", "4", "4", 236, 8, 70, 58)
+        Me.bt_5 = Tecla(Me.PanelTeclado, "bt_5", "5", "5", 312, 8, 70, 58)
+        Me.bt_6 = Tecla(Me.PanelTeclado, "bt_6", "6", "6", 388, 8, 70, 58)
+        Me.bt_7 = Tecla(Me.PanelTeclado, "bt_7", "7", "7", 464, 8, 70, 58)
+        Me.bt_8 = Tecla(Me.PanelTeclado, "bt_8", "8", "8", 540, 8, 70, 58)
+        Me.bt_9 = Tecla(Me.PanelTeclado, "bt_9", "9", "9", 616, 8, 70, 58)
+        Me.bt_0 = Tecla(Me.PanelTeclado, "bt_0", "0", "0", 692, 8, 70, 58)
+        Me.bt_ce = Tecla(Me.PanelTeclado, "bt_ce", "←", "Borrar", 768, 8, 70, 58)
+        Me.Button2 = Tecla(Me.PanelTeclado, "Button2", "Q", "Q", 28, 72, 70, 58)
+        Me.Button5 = Tecla(Me.PanelTeclado, "Button5", "W", "W", 104, 72, 70, 58)
+        Me.Button6 = Tecla(Me.PanelTeclado, "Button6", "E", "E", 180, 72, 70, 58)
+        Me.Button7 = Tecla(Me.PanelTeclado, "Button7", "R", "R", 256, 72, 70, 58)
+        Me.Button8 = Tecla(Me.PanelTeclado, "Button8", "T", "T", 332, 72, 70, 58)
+        Me.Button9 = Tecla(Me.PanelTeclado, "Button9", "Y", "Y", 408, 72, 70, 58)
+        Me.Button10 = Tecla(Me.PanelTeclado, "Button10", "U", "U", 484, 72, 70, 58)
+        Me.Button11 = Tecla(Me.PanelTeclado, "Button11", "I", "I", 560, 72, 70, 58)
+        Me.Button12 = Tecla(Me.PanelTeclado, "Button12", "O", "O", 636, 72, 70, 58)
+        Me.Button13 = Tecla(Me.PanelTeclado, "Button13", "P", "P", 712, 72, 70, 58)
+        Me.Button14 = Tecla(Me.PanelTeclado, "Button14", "A", "A", 48, 136, 70, 58)
+        Me.Button15 = Tecla(Me.PanelTeclado, "Button15", "S", "S", 124, 136, 70, 58)
+        Me.Button16 = Tecla(Me.PanelTeclado, "Button16", "D", "D", 200, 136, 70, 58)
+        Me.Button17 = Tecla(Me.PanelTeclado, "Button17", "F", "F", 276, 136, 70, 58)
+        Me.Button18 = Tecla(Me.PanelTeclado, "Button18", "G", "G", 352, 136, 70, 58)
+        Me.Button19 = Tecla(Me.PanelTeclado, "Button19", "H", "H", 428, 136, 70, 58)
+        Me.Button20 = Tecla(Me.PanelTeclado, "Button20", "J", "J", 504, 136, 70, 58)
+        Me.Button21 = Tecla(Me.PanelTeclado, "Button21", "K", "K", 580, 136, 70, 58)
+        Me.Button22 = Tecla(Me.PanelTeclado, "Button22", "L", "L", 656, 136, 70, 58)
+        Me.Button23 = Tecla(Me.PanelTeclado, "Button23", "Ñ", "Ñ", 732, 136, 70, 58)
+        Me.Button24 = Tecla(Me.PanelTeclado, "Button24", "Z", "Z", 68, 200, 70, 58)
+        Me.Button25 = Tecla(Me.PanelTeclado, "Button25", "X", "X", 144, 200, 70, 58)
+        Me.Button26 = Tecla(Me.PanelTeclado, "Button26", "C", "C", 220, 200, 70, 58)
+        Me.Button27 = Tecla(Me.PanelTeclado, "Button27", "V", "V", 296, 200, 70, 58)
+        Me.Button28 = Tecla(Me.PanelTeclado, "Button28", "B", "B", 372, 200, 70, 58)
+        Me.Button29 = Tecla(Me.PanelTeclado, "Button29", "N", "N", 448, 200, 70, 58)
+        Me.Button30 = Tecla(Me.PanelTeclado, "Button30", "M", "M", 524, 200, 70, 58)
+        Me.Button31 = Tecla(Me.PanelTeclado, "Button31", ",", ",", 600, 200, 70, 58)
+        Me.Button32 = Tecla(Me.PanelTeclado, "Button32", ".", ".", 676, 200, 70, 58)
+        Me.Button33 = Tecla(Me.PanelTeclado, "Button33", "-", "-", 752, 200, 70, 58)
+        Me.Button34 = Tecla(Me.PanelTeclado, "Button34", "@", "@", 68, 264, 70, 58)
+        Me.Button35 = Tecla(Me.PanelTeclado, "Button35", "_", "_", 144, 264, 70, 58)
+        Me.Button36 = Tecla(Me.PanelTeclado, "Button36", "Espacio", "/", 220, 264, 298, 58)
         Me.ResumeLayout(False)
     End Sub
 End Class

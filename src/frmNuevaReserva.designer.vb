@@ -42,14 +42,6 @@ Partial Class frmNuevaReserva
     Friend WithEvents Button2 As Button
 
 
-    ''' <summary>Places a control on its container at the given bounds, with its name and text.</summary>
-    Private Shared Sub Situar(contenedor As Control, control As Control, nombre As String, texto As String, x As Integer, y As Integer, ancho As Integer, alto As Integer)
-        control.Name = nombre
-        control.Text = texto
-        control.SetBounds(x, y, ancho, alto)
-        contenedor.Controls.Add(control)
-    End Sub
-
     ''' <summary>
     ''' A key of an on-screen keyboard, placed after the keys already on it, 11 to a row. Its Tag
     ''' is what it types; a longer Tag names a key.
@@ -57,7 +49,7 @@ Partial Class frmNuevaReserva
     Private Shared Function Tecla(teclado As Panel, nombre As String, texto As String, etiqueta As String) As Button
         Dim n As Integer = teclado.Controls.Count
         Dim boton As New Button With {.Tag = etiqueta}
-        Situar(teclado, boton, nombre, texto, 4 + (n Mod 11) * 44, 4 + (n \ 11) * 44, 42, 42)
+        Colocar(teclado, boton, nombre, texto, 4 + (n Mod 11) * 44, 4 + (n \ 11) * 44, 42, 42)
         Return boton
     End Function
 
@@ -103,46 +95,46 @@ Partial Class frmNuevaReserva
         Me.Font = New Font("Arial", 10)
 
         ' Client data: phone, name, e-mail and party size, with the lookups beside their boxes.
-        Situar(Me, Me.Panel1, "Panel1", "", 8, 8, 470, 420)
-        Situar(Me.Panel1, Me.Label1, "Label1", "Teléfono", 8, 14, 110, 26)
-        Situar(Me.Panel1, Me.txtTelefono, "txtTelefono", "", 120, 10, 270, 30)
-        Situar(Me.Panel1, Me.PicTel, "PicTel", "", 400, 8, 34, 34)
-        Situar(Me.Panel1, Me.Label2, "Label2", "Nombre", 8, 64, 110, 26)
-        Situar(Me.Panel1, Me.txtNombre, "txtNombre", "", 120, 60, 314, 30)
-        Situar(Me.Panel1, Me.Label6, "Label6", "Correo", 8, 114, 110, 26)
-        Situar(Me.Panel1, Me.txtCorreo, "txtCorreo", "", 120, 110, 270, 30)
-        Situar(Me.Panel1, Me.picCorreo, "picCorreo", "", 400, 108, 34, 34)
-        Situar(Me.Panel1, Me.Label3, "Label3", "Comensales", 8, 164, 110, 26)
-        Situar(Me.Panel1, Me.txtNroComensales, "txtNroComensales", "", 120, 160, 80, 30)
-        Situar(Me.Panel1, Me.btnBuscar, "btnBuscar", "Buscar cliente", 8, 210, 150, 50)
-        Situar(Me.Panel1, Me.btnPLantilla, "btnPLantilla", "Plantillas", 168, 210, 150, 50)
-        Situar(Me.Panel1, Me.lblNoEncontrado, "lblNoEncontrado", "", 8, 280, 430, 80)
+        Colocar(Me, Me.Panel1, "Panel1", "", 8, 8, 470, 420)
+        Colocar(Me.Panel1, Me.Label1, "Label1", "Teléfono", 8, 14, 110, 26)
+        Colocar(Me.Panel1, Me.txtTelefono, "txtTelefono", "", 120, 10, 270, 30)
+        Colocar(Me.Panel1, Me.PicTel, "PicTel", "", 400, 8, 34, 34)
+        Colocar(Me.Panel1, Me.Label2, "Label2", "Nombre", 8, 64, 110, 26)
+        Colocar(Me.Panel1, Me.txtNombre, "txtNombre", "", 120, 60, 314, 30)
+        Colocar(Me.Panel1, Me.Label6, "Label6", "Correo", 8, 114, 110, 26)
+        Colocar(Me.Panel1, Me.txtCorreo, "txtCorreo", "", 120, 110, 270, 30)
+        Colocar(Me.Panel1, Me.picCorreo, "picCorreo", "", 400, 108, 34, 34)
+        Colocar(Me.Panel1, Me.Label3, "Label3", "Comensales", 8, 164, 110, 26)
+        Colocar(Me.Panel1, Me.txtNroComensales, "txtNroComensales", "", 120, 160, 80, 30)
+        Colocar(Me.Panel1, Me.btnBuscar, "btnBuscar", "Buscar cliente", 8, 210, 150, 50)
+        Colocar(Me.Panel1, Me.btnPLantilla, "btnPLantilla", "Plantillas", 168, 210, 150, 50)
+        Colocar(Me.Panel1, Me.lblNoEncontrado, "lblNoEncontrado", "", 8, 280, 430, 80)
         Me.PicTel.BackColor = Color.SteelBlue
         Me.picCorreo.BackColor = Color.SteelBlue
         Me.lblNoEncontrado.ForeColor = Color.Firebrick
         Me.lblNoEncontrado.Visible = False
 
         ' Day and hour: the day with its buttons and calendar, the hour with its 15-minute steps.
-        Situar(Me, Me.Label5, "Label5", "Fecha", 490, 14, 60, 26)
-        Situar(Me, Me.btnDiaMenos, "btnDiaMenos", "<", 550, 8, 40, 36)
-        Situar(Me, Me.lblFecha, "lblFecha", "", 595, 14, 130, 26)
-        Situar(Me, Me.btnDiaMas, "btnDiaMas", ">", 730, 8, 40, 36)
-        Situar(Me, Me.mv_Reserva, "mv_Reserva", "", 490, 52, 230, 165)
+        Colocar(Me, Me.Label5, "Label5", "Fecha", 490, 14, 60, 26)
+        Colocar(Me, Me.btnDiaMenos, "btnDiaMenos", "<", 550, 8, 40, 36)
+        Colocar(Me, Me.lblFecha, "lblFecha", "", 595, 14, 130, 26)
+        Colocar(Me, Me.btnDiaMas, "btnDiaMas", ">", 730, 8, 40, 36)
+        Colocar(Me, Me.mv_Reserva, "mv_Reserva", "", 490, 52, 230, 165)
         Me.mv_Reserva.MaxSelectionCount = 1
-        Situar(Me, Me.Label4, "Label4", "Hora", 490, 318, 60, 26)
-        Situar(Me, Me.Button78, "Button78", "-15", 550, 310, 50, 40)
-        Situar(Me, Me.txtHoraReserva, "txtHoraReserva", "", 605, 314, 110, 30)
-        Situar(Me, Me.Button79, "Button79", "+15", 720, 310, 50, 40)
-        Situar(Me, Me.Label7, "Label7", "15 minutos", 605, 354, 110, 26)
+        Colocar(Me, Me.Label4, "Label4", "Hora", 490, 318, 60, 26)
+        Colocar(Me, Me.Button78, "Button78", "-15", 550, 310, 50, 40)
+        Colocar(Me, Me.txtHoraReserva, "txtHoraReserva", "", 605, 314, 110, 30)
+        Colocar(Me, Me.Button79, "Button79", "+15", 720, 310, 50, 40)
+        Colocar(Me, Me.Label7, "Label7", "15 minutos", 605, 354, 110, 26)
 
         ' Commands.
-        Situar(Me, Me.btnAceptar, "btnAceptar", "Aceptar", 790, 8, 200, 70)
-        Situar(Me, Me.bt_salir, "bt_salir", "Salir", 790, 88, 200, 70)
+        Colocar(Me, Me.btnAceptar, "btnAceptar", "Aceptar", 790, 8, 200, 70)
+        Colocar(Me, Me.bt_salir, "bt_salir", "Salir", 790, 88, 200, 70)
 
         ' The on-screen keyboards: capitals and digits, and small letters.
-        Situar(Me, Me.LineaHorizontal1, "LineaHorizontal1", "", 8, 434, 984, 4)
-        Situar(Me, Me.PanelTeclado, "PanelTeclado", "", 8, 448, 490, 184)
-        Situar(Me, Me.Panel2, "Panel2", "", 502, 448, 490, 184)
+        Colocar(Me, Me.LineaHorizontal1, "LineaHorizontal1", "", 8, 434, 984, 4)
+        Colocar(Me, Me.PanelTeclado, "PanelTeclado", "", 8, 448, 490, 184)
+        Colocar(Me, Me.Panel2, "Panel2", "", 502, 448, 490, 184)
         Me.bt_1 = Tecla(Me.PanelTeclado, "bt_1", "1", "1")
         Me.bt_2 = Tecla(Me.PanelTeclado, "bt_2", "2", "2")
         Me.bt_3 = Tecla(Me.PanelTeclado, "bt_3", "3", "3")

@@ -9,14 +9,6 @@ Partial Public Class frmPrincipal
     Friend WithEvents colEmail As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents colIdReserva As System.Windows.Forms.DataGridViewTextBoxColumn
 
-    ''' <summary>Places a control on its container at the given bounds, with its name and text.</summary>
-    Private Shared Sub Colocar(contenedor As Control, control As Control, nombre As String, texto As String, x As Integer, y As Integer, ancho As Integer, alto As Integer)
-        control.Name = nombre
-        control.Text = texto
-        control.SetBounds(x, y, ancho, alto)
-        contenedor.Controls.Add(control)
-    End Sub
-
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Me.PanelSuperior = New Panel

@@ -87,8 +87,8 @@ Public Class BuscarClienteTests
         Assert.Equal(Color.Khaki, buscar.txtNombre.BackColor)
         Lanzar(buscar.txtNombre, "OnLostFocus", EventArgs.Empty)
         Assert.Equal(Color.White, buscar.txtNombre.BackColor)
-        For Each tecla In {buscar.Button14, buscar.Button36, buscar.bt_4, buscar.bt_5, buscar.bt_ce}
-            tecla.PerformClick()
+        For Each boton In {buscar.Button14, buscar.Button36, buscar.bt_4, buscar.bt_5, buscar.bt_ce}
+            boton.PerformClick()
         Next
         Assert.Equal("A 4", buscar.txtNombre.Text)
     End Sub

@@ -50,10 +50,10 @@ Public Class BuscarEmailTests
     Sub Teclado_CadaTeclaEscribeEnElCuadroConFoco()
         Lanzar(correo.txtCorreo, "OnGotFocus", EventArgs.Empty)
         Assert.Equal(Color.Khaki, correo.txtCorreo.BackColor)
-        For Each tecla As Button In correo.Panel2.Controls
+        For Each boton As Button In correo.Panel2.Controls
             correo.txtCorreo.Text = "x"
-            tecla.PerformClick()
-            Assert.Equal(If(tecla.Tag = ChrW(8), "", "x" & tecla.Tag), correo.txtCorreo.Text)
+            boton.PerformClick()
+            Assert.Equal(If(boton.Tag = ChrW(8), "", "x" & boton.Tag), correo.txtCorreo.Text)
         Next
         Lanzar(correo.txtCorreo, "OnLostFocus", EventArgs.Empty)
         Assert.Equal(Color.White, correo.txtCorreo.BackColor)
