@@ -109,6 +109,7 @@ Partial Public Class frmPrincipal
         Colocar(Me, Me.gridDetalles, "gridDetalles", "", 10, 150, 760, 580)
 
         ' Right column: calendar, shifts, confirmations and commands.
+        Me.SelFecha.Font = New Font("Arial", 9)
         Colocar(Me, Me.SelFecha, "SelFecha", "", 785, 150, 230, 160)
         Colocar(Me, Me.GroupBox1, "GroupBox1", "Turnos", 785, 318, 230, 100)
         Colocar(Me.GroupBox1, Me.btnHorarioDesayuno, "btnHorarioDesayuno", "Desayuno", 5, 18, 108, 36)

@@ -19,6 +19,9 @@ Namespace Global.Suplentes
             Dim btnCancelar As New Button With {.Name = "btnCancelar", .Text = "Cancelar", .DialogResult = DialogResult.Cancel, .Size = New Size(100, 36)}
             Dim btnAceptar As New Button With {.Name = "btnAceptar", .Text = "Aceptar", .DialogResult = DialogResult.OK, .Size = New Size(100, 36)}
             botones.Controls.AddRange({btnCancelar, btnAceptar})
+            ' Shown modeless, a DialogResult does not close the window: either button closes it then.
+            AddHandler btnAceptar.Click, Sub() If Not Modal Then Close()
+            AddHandler btnCancelar.Click, Sub() If Not Modal Then Close()
             Controls.Add(txtDatos)
             Controls.Add(botones)
             AcceptButton = btnAceptar
