@@ -134,14 +134,13 @@ Public Class NuevaReservaTests
     <Fact>
     Sub Plantilla_SeMuestraYSalir_CancelaSinGrabar()
         Dim f = Abrir()
-        f.btnPLantilla.PerformClick()
         ' Shown modeless, each of its buttons closes it, and the next click opens it anew.
         For Each boton In {"btnAceptar", "btnCancelar"}
+            f.btnPLantilla.PerformClick()
             Dim plantillas = Application.OpenForms.OfType(Of ServicioCorreos.frmPrincipal).Single()
             Assert.True(plantillas.Visible)
             CType(plantillas.Controls.Find(boton, True).Single(), Button).PerformClick()
             Assert.Empty(Application.OpenForms.OfType(Of ServicioCorreos.frmPrincipal))
-            If boton = "btnAceptar" Then f.btnPLantilla.PerformClick()
         Next
         Rellenar(f, "ana@correo.example")
         f.bt_salir.PerformClick()
