@@ -23,7 +23,7 @@ INSERT INTO salonesmesas VALUES (1, 1, 1), (1, 2, 2), (1, 3, 3), (1, 4, 0), (2, 
 CREATE TABLE contactos (codigo INTEGER PRIMARY KEY AUTOINCREMENT, nomcontacto TEXT, telfcontacto TEXT);
 CREATE TABLE reservas (codigo INTEGER PRIMARY KEY, fecha DATETIME, hora DATETIME, codsalon INTEGER, mesa INTEGER,
     comensales INTEGER, nombre TEXT, telefono TEXT, email TEXT, descripcion TEXT NOT NULL DEFAULT '', codcontacto INTEGER,
-    envmensaje BOOLEAN, telvisitado BOOLEAN, fechaini DATETIME, fechamod DATETIME, correo_enviado BOOLEAN, mensaje_enviado BOOLEAN,
+    envmensaje BOOLEAN, telvisitado BOOLEAN, fechaini DATETIME, fechamod DATETIME, correo_enviado BOOLEAN, mensaje_enviado BOOLEAN, codigo_cliente INTEGER,
     personas INTEGER GENERATED ALWAYS AS (comensales), numreserva INTEGER GENERATED ALWAYS AS (codigo),
     IdReserva INTEGER GENERATED ALWAYS AS (codigo));
 CREATE TRIGGER reservas_contacto AFTER INSERT ON reservas WHEN new.codcontacto IS NULL BEGIN
@@ -61,12 +61,13 @@ CREATE TABLE R_reserva (id INTEGER PRIMARY KEY, id_evento INTEGER, nombre_reserv
 INSERT INTO R_reserva VALUES (1, 1, 'Lucía Pérez', 4, 1, 'Cumpleaños', '1899-12-30 14:00:00', '', '600111222', date('now', 'localtime'), 0, 0),
                              (2, 2, 'Marcos Ruiz', 2, 1, '', '1899-12-30 21:00:00', 'Ventana', '600333444', date('now', 'localtime'), 0, 0);
 
--- The client search (cliente) and the stored e-mail addresses (correo).
+-- The client search (cliente, and Casa_Rural for the customers it creates) and the stored e-mail addresses (correo).
 CREATE TABLE cliente (codigo INTEGER PRIMARY KEY AUTOINCREMENT, codigo_cliente INTEGER, nomCli TEXT, Telefono TEXT, Telefono1 TEXT,
     Movil TEXT, Codigo_Postal TEXT, cif TEXT, E_mail TEXT, Numero TEXT, Piso TEXT, Puerta TEXT, Direccion TEXT, Poblacion TEXT, Provincia TEXT);
 INSERT INTO cliente (codigo_cliente, nomCli, Telefono, Telefono1, Movil, Codigo_Postal, cif, E_mail, Numero, Piso, Puerta, Direccion, Poblacion, Provincia) VALUES
     (1, 'Lucía Pérez', '910111222', '600111222', '600111222', '28001', '12345678A', 'lucia@correo.example', '5', '2', 'B', 'Calle Mayor', 'Madrid', 'Madrid'),
     (2, 'Marcos Ruiz', '910333444', '600333444', '600333444', '41002', '87654321B', 'marcos@correo.example', '12', '1', 'A', 'Avenida del Puerto', 'Sevilla', 'Sevilla'),
     (3, 'Elena Gil', '910555666', '600555666', '600555666', '46003', '11223344C', 'elena@correo.example', '3', '4', 'C', 'Plaza Nueva', 'Valencia', 'Valencia');
+CREATE TABLE Casa_Rural (Codigo_Clientes INTEGER);
 CREATE TABLE correo (mail_direccion TEXT);
 INSERT INTO correo VALUES ('lucia@correo.example');

@@ -188,7 +188,12 @@ Partial Public Class frmBuscarCliente
 
         dialogoModal = nuevoCliente.ShowDialog()
 
-        ObtenerDatosBusquedaClientes()
+        ' A cancelled editor chooses no customer and takes its placeholder row away.
+        If dialogoModal = Windows.Forms.DialogResult.OK Then
+            ObtenerDatosBusquedaClientes()
+        Else
+            conexion.GrabacionBD("Delete From cliente Where codigo = ?", conexion.ConsultaBD_DataTable("Select @@Identity").Rows(0)(0))
+        End If
     End Sub
     Sub ObtenerDatosBusquedaClientes()
         Dim sqlSentencia As String
@@ -208,7 +213,7 @@ Partial Public Class frmBuscarCliente
         End If
         lectorSql.Close()
 
-        rtnGrabacion = conexion.GrabacionBD("Insert into Casa_Rural (Codigo_Clientes) values ()")
+        rtnGrabacion = conexion.GrabacionBD("Insert into Casa_Rural (Codigo_Clientes) values (?)", ValorSeleccionado)
 
         ' Only a positive code closes the dialog with OK.
         If ValorSeleccionado > 0 Then
@@ -225,15 +230,16 @@ Partial Public Class frmBuscarCliente
 
         ValorSeleccionado = -1
 
-        sqlSentencia = "Select @@Identity CodigoIntroducido"
-        lectorSql = conexion.ConsultaBD_DataTableReader(sqlSentencia)
+        ' The modified customer's code, read back in case the editor removed it.
+        sqlSentencia = "Select codigo As CodigoIntroducido From cliente Where codigo = ?"
+        lectorSql = conexion.ConsultaBD_DataTableReader(sqlSentencia, intCodigoCliente)
         If lectorSql.Read Then
             'se comprueba si está siendo utilizado
             ValorSeleccionado = IIf(IsDBNull(lectorSql.Item("CodigoIntroducido")), -1, lectorSql.Item("CodigoIntroducido"))
         End If
         lectorSql.Close()
 
-        rtnGrabacion = conexion.GrabacionBD("Update Reservas set codigo_cliente = ")
+        rtnGrabacion = conexion.GrabacionBD("Update Reservas set codigo_cliente = ? Where Codigo = ?", ValorSeleccionado, idReserva)
 
         If ValorSeleccionado > 0 Then
             Valor = ValorSeleccionado
@@ -250,7 +256,7 @@ Partial Public Class frmBuscarCliente
 
         ' The seven boxes checked here are the only ones that count. When all of them are empty,
         ' no filter is added and the grid lists every customer.
-        If txtNombre.Text.Length = 0 And txtApellidos.Text.Length = 0 And txtTelefono.Text.Length = 0 And txtEmail.Text.Length = 0 And txtDni.Text.Length = 0 And txtPoblacion.Text.Length = 0 And txtProvincia.Text.Length = 0 Then
+        If txtNombre.Text.Length = 0 And txtApellidos.Text.Length = 0 And txtTelefono.Text.Length = 0 And txtEmail.Text.Length = 0 And txtDni.Text.Length = 0 And txtCPostal.Text.Length = 0 And txtDir.Text.Length = 0 Then
             txtNombre.Focus()
         Else
             ' This check comes after the emptiness test, so a box holding only "Nombre" still
@@ -263,8 +269,8 @@ Partial Public Class frmBuscarCliente
             If txtTelefono.Text <> "" Then sentenciaSql = sentenciaSql + " And E_mail = '" & txtTelefono.Text.Replace("'", "''") + "' "
             If txtEmail.Text <> "" Then sentenciaSql = sentenciaSql + " And Numero = '" & txtEmail.Text.Replace("'", "''") + "' "
             If txtDni.Text <> "" Then sentenciaSql = sentenciaSql + " And piso = '" & txtDni.Text.Replace("'", "''") + "' "
-            If txtPoblacion.Text <> "" Then sentenciaSql = sentenciaSql + " And Puerta = '" & txtPoblacion.Text.Replace("'", "''") + "' "
-            If txtProvincia.Text <> "" Then sentenciaSql = sentenciaSql + " And Direccion = '" & txtProvincia.Text.Replace("'", "''") + "' "
+            If txtCPostal.Text <> "" Then sentenciaSql = sentenciaSql + " And Puerta = '" & txtCPostal.Text.Replace("'", "''") + "' "
+            If txtDir.Text <> "" Then sentenciaSql = sentenciaSql + " And Direccion = '" & txtDir.Text.Replace("'", "''") + "' "
 
             ' This condition applies only to filtered searches, never to the unfiltered list.
             sentenciaSql = sentenciaSql + " And Codigo_Postal <> ''"
@@ -340,8 +346,8 @@ Partial Public Class frmBuscarCliente
     Private Sub frmBuscarCliente_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Every query here goes through conexion, built on the caller's connection.
         conexion = New ConexionNet(cnSup)
-        ' This also makes txtTelefono the first target of the on-screen keyboard.
-        Me.txtTelefono.Focus()
+        ' This also makes txtTelefono the first target of the on-screen keyboard once the form shows.
+        Me.ActiveControl = Me.txtTelefono
     End Sub
 
 
@@ -353,7 +359,7 @@ Partial Public Class frmBuscarCliente
         ' intCodigoCliente stays 0 until a grid row is clicked, so this does nothing before that.
         If intCodigoCliente > 0 Then
 
-            rtnGrabacion = conexion.GrabacionBD("Update Reservas set CodigoCliente = " & intCodigoCliente & " Where Codigo = ")
+            rtnGrabacion = conexion.GrabacionBD("Update Reservas set codigo_cliente = ? Where Codigo = ?", intCodigoCliente, idReserva)
 
             nuevoCliente = New Clientes.frmPrincipal(
                 cnSup,

@@ -21,7 +21,8 @@ Partial Public Class frmBuscarCliente
     Dim obj_ConSup As UtilidadesNet.ConexionNet
     Dim obj_Comprobaciones As New UtilidadesNet.ComprobacionesNet
     Dim idCliente As Long = -1
-    Dim idReserva As Long = -1
+    ' The booking being edited, whose customer Modificar sets; -1 for none.
+    Friend idReserva As Long = -1
 
     ''' <summary>
     ''' Single shared window: only the first call builds it with these arguments, and later calls
@@ -134,10 +135,11 @@ Partial Public Class frmBuscarCliente
                     ' Only cnSup is replaced; obj_ConSup, NombreBD and the colour and resize
                     ' helpers keep the earlier connection.
                     cnSup = New OleDbConnection(con)
-                    ' A failed Open is swallowed, leaving cnSup assigned but closed.
+                    ' A failed Open is shown as a file that cannot be read.
                     Try
                         cnSup.Open()
                     Catch exc As Exception
+                        Throw
                     End Try
                 End If
             Catch Ex As Exception
@@ -162,13 +164,17 @@ Partial Public Class frmBuscarCliente
         Dim cn As New OleDbConnection(con)
         ' This connection is local to the lookup and closed once the row is read.
         cn.Open()
-        Dim obj_con As New UtilidadesNet.ConexionNet(cn)
-        Dim obj_dtr As DataTableReader = obj_con.ConsultaBD_DataTableReader("SELECT * FROM [Empresa2]")
-        If obj_dtr.Read Then
-            disco = obj_dtr.Item("Disco")
-            procesador = obj_dtr.Item("Procesador")
-        End If
-        cn.Close()
+        Try
+            Dim obj_con As New UtilidadesNet.ConexionNet(cn)
+            Dim obj_dtr As DataTableReader = obj_con.ConsultaBD_DataTableReader("SELECT * FROM [Empresa2]")
+            If obj_dtr.Read Then
+                disco = obj_dtr.Item("Disco")
+                procesador = obj_dtr.Item("Procesador")
+            End If
+            obj_dtr.Close()
+        Finally
+            cn.Close()
+        End Try
     End Sub
 
     'Form reemplaza a Dispose para limpiar la lista de componentes.

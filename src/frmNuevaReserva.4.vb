@@ -352,8 +352,9 @@ Partial Public Class frmNuevaReserva
     End Sub
 
     Private Sub btnBuscar_Click(sender As Object, e As EventArgs) Handles btnBuscar.Click
-        ' The search dialog gets the same connection and server details as this form.
+        ' The search dialog gets the same connection and server details as this form, and its booking.
         Dim frmBuscar As New frmBuscarCliente(cnEnvioMensajes_BD2017, disco, proc, idioma)
+        frmBuscar.idReserva = codigoReserva
 
         Dim resp As DialogResult = frmBuscar.ShowDialog()
         If resp = Windows.Forms.DialogResult.OK Then

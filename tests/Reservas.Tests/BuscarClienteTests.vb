@@ -50,33 +50,43 @@ Public Class BuscarClienteTests
     End Sub
 
     <Fact>
-    Sub Nuevo_InsertaAbreElEditorYDevuelveElCodigoNuevo()
-        Dim vistos = Responder(Sub() buscar.btnNuevo.PerformClick(), Function(d) DialogResult.OK)
+    Sub Nuevo_CancelarNoDejaFilaYAceptarDevuelveYApuntaElCodigoNuevo()
+        Dim vistos = Responder(Sub() buscar.btnNuevo.PerformClick(), Function(d) DialogResult.Cancel)
         Assert.Equal("DatosGestion.mdb", TextoDe(vistos.Single()))
-        Assert.Equal(4L, Valor(datos, "SELECT max(codigo) FROM cliente"))
+        Assert.Equal(3L, Valor(datos, "SELECT count(*) FROM cliente"))
+        Assert.Equal(DialogResult.None, buscar.DialogResult)
+        Responder(Sub() buscar.btnNuevo.PerformClick(), Function(d) DialogResult.OK)
+        Dim nuevo = CLng(Valor(datos, "SELECT max(codigo) FROM cliente"))
         Assert.Equal(DialogResult.OK, buscar.DialogResult)
-        Assert.Equal(4L, buscar.Valor)
+        Assert.Equal(nuevo, buscar.Valor)
+        Assert.Equal(nuevo, Valor(datos, "SELECT Codigo_Clientes FROM Casa_Rural"))
     End Sub
 
     <Fact>
-    Sub Modificar_SoloTrasPulsarUnaFilaAbreElEditorYLuegoTomaElUltimoCodigo()
+    Sub Modificar_SoloTrasPulsarUnaFilaAbreElEditorYDevuelveEseClientePuestoEnLaReserva()
         Assert.Empty(Responder(Sub() buscar.btnModificar.PerformClick(), Function(d) DialogResult.OK))
+        buscar.idReserva = 1
         buscar.btnBuscar.PerformClick()
         Pulsar("editar", 1)
         Dim vistos = Responder(Sub() buscar.btnModificar.PerformClick(), Function(d) DialogResult.OK)
         Assert.Equal("Clientes", vistos.Single().Text)
-        ' ObtenerDatosBusquedaClientesModificacion returns @@Identity of the connection.
-        Assert.Equal(CLng(Valor(datos, "Select @@Identity")), buscar.Valor)
+        Assert.Equal(DialogResult.OK, buscar.DialogResult)
+        Assert.Equal(2L, buscar.Valor)
+        Assert.Equal({"1:2"}, datos.ConsultaBD_DataTable("SELECT codigo || ':' || codigo_cliente FROM reservas WHERE codigo_cliente IS NOT NULL").Rows.Cast(Of DataRow).Select(Function(f) f(0)))
     End Sub
 
     <Fact>
-    Sub Limpiar_VaciaLosFiltrosYSalirCancela()
+    Sub Limpiar_VaciaLosFiltrosSinQueLaDireccionMostradaFiltreYSalirCancela()
+        buscar.btnBuscar.PerformClick()
+        Pulsar("editar", 0)
         Dim filtros = {buscar.txtTelefono, buscar.txtDni, buscar.txtDir, buscar.txtNombre, buscar.txtApellidos, buscar.txtCPostal, buscar.txtEmail}
         For Each caja In filtros
             caja.Text = "x"
         Next
         buscar.btnLimpiar.PerformClick()
         Assert.All(filtros, Sub(c) Assert.Equal("", c.Text))
+        buscar.btnBuscar.PerformClick()
+        Assert.Equal({1L, 2L, 3L}, Codigos())
         buscar.btnSalir.PerformClick()
         Assert.Equal(DialogResult.Cancel, buscar.DialogResult)
     End Sub

@@ -120,14 +120,18 @@ Public Class NuevaReservaTests
 
     <Fact>
     Sub Buscar_AbreLaBusquedaYRellenaConElClienteElegido()
-        Using f = Abrir()
+        Using f = Abrir(1)
+            Dim reserva As Long
             Dim vistos = Responder(Sub() f.btnBuscar.PerformClick(),
                                    Function(d)
+                                       ' The search gets the booking, for Modificar to give it the customer.
+                                       reserva = CType(d, frmBuscarCliente).idReserva
                                        CType(d, frmBuscarCliente).Valor = 2
                                        Return DialogResult.OK
                                    End Function)
             Assert.IsType(Of frmBuscarCliente)(Assert.Single(vistos))
             Assert.Equal({"Marcos", "600333444"}, {f.txtNombre.Text, f.txtTelefono.Text})
+            Assert.Equal(1L, reserva)
         End Using
     End Sub
 
