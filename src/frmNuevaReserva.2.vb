@@ -197,10 +197,11 @@ Partial Public Class frmNuevaReserva
                 If ficheroDatos.Length > 0 Then
                     Dim cadena As String = "Provider=Microsoft.Jet.OLEDB.4.0;Persist Security Info=False;Data Source=" + ficheroDatos
                     cnEnvioMensajes_BD2017 = New OleDbConnection(cadena)
+                    ' A failed Open is shown as a database that cannot be opened.
                     Try
                         cnEnvioMensajes_BD2017.Open()
                     Catch exc1 As Exception
-
+                        Throw
                     End Try
                 End If
             Catch Ex As Exception

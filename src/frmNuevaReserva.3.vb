@@ -173,7 +173,7 @@ Partial Public Class frmNuevaReserva
 
     Private Sub txtNroComensales_GotFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtNroComensales.GotFocus
         txtNroComensales.SelectionStart = 0
-        txtNroComensales.SelectionLength = Len(txtNroComensales.TextLength)
+        txtNroComensales.SelectionLength = txtNroComensales.TextLength
         ' The focused box becomes the keypad target. Boxes without this handler never receive
         ' keypad input.
         txtControl = CType(tecla, TextBox)
@@ -241,6 +241,7 @@ Partial Public Class frmNuevaReserva
                 DatosLocal()
                 Dim frmEnviomail As New EnvioMensajes.frmMensaje(cnEnvioMensajes_BD2017, disco, proc, util, idioma, CInt(idCliente), Me.PayloadFromFile_CuerpoHTMLNota, txtTelefono.Text)
                 Dim respuestaemail As DialogResult = frmEnviomail.ShowDialog()
+                frmEnviomail.Dispose()
                 oConexion.Update_BD_Local(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9707), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9792), "", False, A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9777) & idReserva, False, "", "", "", -1)
             End If
             ' The form closes with OK only after every step has run. When validation fails, the

@@ -375,10 +375,11 @@ Partial Public Class frmNuevaReserva
 
     ''' <summary>
     ''' Text in the phone box is searched with BuscarClienteEmail, i.e. as an email substring or an
-    ''' exact telefono1 match. Any non-empty text is searched.
+    ''' exact telefono1 match. More than 3 characters are required, which matches the 4 character
+    ''' message.
     ''' </summary>
     Private Sub PicTel_Click(sender As Object, e As EventArgs) Handles PicTel.Click
-        If (txtTelefono.Text.Length > 0) Then
+        If (txtTelefono.Text.Length > 3) Then
             If BuscarClienteEmail(txtTelefono.Text) Then
                 lblNoEncontrado.Visible = False
                 With txtNroComensales

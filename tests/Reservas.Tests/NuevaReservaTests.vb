@@ -95,6 +95,11 @@ Public Class NuevaReservaTests
         f.Button78.PerformClick()
         f.Button78.PerformClick()
         Assert.Equal("20:45", f.txtHoraReserva.Text)
+        ' An hour that is no time is left as typed.
+        f.txtHoraReserva.Text = "25:99"
+        f.Button79.PerformClick()
+        f.Button78.PerformClick()
+        Assert.Equal("25:99", f.txtHoraReserva.Text)
         f.Close()
     End Sub
 
