@@ -150,6 +150,8 @@ Partial Public Class frmPrincipal
         Dim numreserva As String
 
 
+        ' A room with no tables has no cell to touch.
+        If gridDetalles.CurrentCell Is Nothing Then Exit Sub
         filaOculta = gridDetalles.CurrentCell.RowIndex
         columnaOculta = gridDetalles.CurrentCell.ColumnIndex
         hora = gridDetalles.Rows(filaOculta).HeaderCell.Tag
@@ -192,7 +194,7 @@ Partial Public Class frmPrincipal
     End Sub
 
     Sub MostrarLupaReserva()
-        fr_lupa.Top = (gridDetalles.Height / 2) + (fr_lupa.Height / 2)
+        fr_lupa.Top = gridDetalles.Top + (gridDetalles.Height / 2) - (fr_lupa.Height / 2)
         fr_lupa.Left = (gridDetalles.Width / 2) - (fr_lupa.Width / 2)
         fr_lupa.BackColor = gridDetalles.CurrentCell.Style.BackColor
         fr_lupa.Visible = True
@@ -301,8 +303,8 @@ Partial Public Class frmPrincipal
         Dim Salon As String
         filaOculta = gridDetalles.CurrentCell.RowIndex
         columnaOculta = gridDetalles.CurrentCell.ColumnIndex
-        numreserva = gridDetalles.Rows(filaOculta).HeaderCell.Tag
-        Salon = gridDetalles.Columns(columnaOculta).HeaderText
+        numreserva = gridDetalles.Rows(filaOculta).Cells(columnaOculta).Tag
+        Salon = _salon
 
         Dim resultadoBorrado As MsgBoxResult = MsgBox(MensajesResx.Texto14820 &
                 Salon & MensajesResx.Texto9889 &

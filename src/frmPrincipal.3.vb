@@ -22,8 +22,8 @@ Partial Public Class frmPrincipal
     Private dias As String
     Private IdCliente As Long
     Private email As String
-    Private mensaje_correo_mobile As String
-    Private mensaje_correo_mobile_final As String
+    Private mensaje_correo_mobile As String = ""
+    Private mensaje_correo_mobile_final As String = ""
     Private IdEstadoReserva As Long
     Private numReserva As Long
     Private formatoFecha As String = "\#MM\/dd\/yyyy\#"
@@ -72,9 +72,11 @@ Partial Public Class frmPrincipal
                 ' CInt throws OverflowException if IdCliente exceeds the Integer range.
                 Dim frElegirMensaje As New EnvioMensajes.frmMensaje(conexion, disco_global, proc_global, objRedimensionar, idioma_programa, CInt(IdCliente), montarMensajeConfirmacion(), lbl_telefono.Text)
                 Dim retorno As DialogResult = frElegirMensaje.ShowDialog
-                ' ShowDialog blocks, so the flag is written only after the dialog closes, whatever
-                ' DialogResult it returns.
-                Dim retorno1 As Integer = _conn.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & _reserva_MostrandoLupa, False, "", "", "", -1)
+                ' ShowDialog blocks, so the flag is written only after the dialog closes, and only
+                ' when the message was sent.
+                If retorno = System.Windows.Forms.DialogResult.OK Then
+                    Dim retorno1 As Integer = _conn.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & _reserva_MostrandoLupa, False, "", "", "", -1)
+                End If
 
             End If
 
@@ -88,7 +90,9 @@ Partial Public Class frmPrincipal
                 ' When neither phone nor address was found, -1 is passed as the client id.
                 Dim frElegirMensaje As New EnvioMensajes.frmMensaje(conexion, disco_global, proc_global, objRedimensionar, idioma_programa, -1, montarMensajeConfirmacion(), lbl_telefono.Text)
                 Dim retorno As DialogResult = frElegirMensaje.ShowDialog
-                Dim retorno1 As Integer = _conn.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & _reserva_MostrandoLupa, False, "", "", "", -1)
+                If retorno = System.Windows.Forms.DialogResult.OK Then
+                    Dim retorno1 As Integer = _conn.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & _reserva_MostrandoLupa, False, "", "", "", -1)
+                End If
 
             Else
                 MsgBox("No se ha encontrado Teléfono o Correo perteneciente al cliente.")
@@ -136,7 +140,7 @@ Partial Public Class frmPrincipal
 
         Dim mensaje As String = ""
 
-        mensaje = nombre_restaurante_salon & ", le confirma su reserva a nombre de " & lbl_nombre.Text & ", el día " & _fecha_Selecionada.ToShortDateString & ", a las " & lbl_hora.Text & ", para " & buscar_bloque_enviar_mobile & " comensales, pudiendo ser hasta " & nombre_reserva
+        mensaje = nombre_restaurante_salon & ", le confirma su reserva a nombre de " & lbl_nombre.Text & ", el día " & _fecha_Selecionada.ToShortDateString & ", a las " & lbl_hora.Text & ", para " & lbl_comensales.Text & " comensales, pudiendo ser hasta " & nombre_reserva
 
         Return mensaje
 

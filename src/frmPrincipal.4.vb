@@ -54,8 +54,10 @@ Partial Public Class frmPrincipal
                 RellenarVariables()
                 Dim frmMsg As New EnvioMensajes.frmMensaje(conexion, disco_global, proc_global, objRedimensionar, idioma_programa, CInt(IdReserva), montarMensajeConfirmacion(), telefono)
                 Dim resultado As DialogResult = frmMsg.ShowDialog()
-                ' The booking is marked as messaged whatever the dialog returned.
-                Dim filas As Integer = _conn.Update_BD_Local("reservas", "mensaje_enviado = True", "", False, "IdReserva = " & CStr(_reserva_MostrandoLupa), False, "", "", "", -1L)
+                ' The booking is marked as messaged only when the message was sent.
+                If resultado = System.Windows.Forms.DialogResult.OK Then
+                    Dim filas As Integer = _conn.Update_BD_Local("reservas", "mensaje_enviado = True", "", False, "IdReserva = " & CStr(_reserva_MostrandoLupa), False, "", "", "", -1L)
+                End If
             ElseIf gridCitas.Columns("colCorreo").Index = e.ColumnIndex Then
                 email_global = CStr(gridCitas.Rows(e.RowIndex).Cells("colEmail").Value)
                 _reserva_MostrandoLupa = CLng(gridCitas.Rows(e.RowIndex).Cells("colIdReserva").Value)
@@ -90,6 +92,8 @@ Partial Public Class frmPrincipal
     Private Sub gridDetalles_DoubleClick(sender As Object, e As EventArgs) Handles gridDetalles.DoubleClick
         Dim fecha, encabezado As String
         Dim columna As Integer
+        ' A room with no tables has no cell to open.
+        If gridDetalles.CurrentCell Is Nothing Then Exit Sub
         Dim fila As Integer = gridDetalles.CurrentCell.RowIndex
         Dim col As Integer = gridDetalles.CurrentCell.ColumnIndex
         ' The row header Tag carries the row's date. A row with an empty Tag opens nothing.
@@ -258,10 +262,10 @@ Partial Public Class frmPrincipal
                     conexion = New OleDbConnection(stringSql)
                     Try
 
-                        ' Errors while opening are caught here with no message, so conexion can
-                        ' stay closed.
+                        ' Errors while opening are shown as a file that cannot be read.
                         conexion.Open()
                     Catch ex As Exception
+                        Throw
                     End Try
 
                 End If

@@ -233,7 +233,8 @@ Partial Public Class frmPrincipal
         End While
 
         Dim anchoColDetalle As Double
-        ' Columns(0) must exist, so the room needs at least one table with orden greater than 0.
+        ' A room with no table of orden greater than 0 has no columns to size.
+        If gridDetalles.Columns.Count = 0 Then Exit Sub
         ' Example: a 1000-pixel grid with a 100-pixel first column and 9 tables gives 900 / 9 =
         ' 100 pixels per column. Below 78 pixels the width is raised to 78.
         anchoColDetalle = (gridDetalles.Width - gridDetalles.Columns(0).Width) / gridDetalles.Columns.Count
@@ -267,6 +268,8 @@ Partial Public Class frmPrincipal
 
         _minut_cambio = 15
         Dim FilaHora As DateTime = _fechain
+        ' A grid with no tables takes no hour rows.
+        If gridDetalles.Columns.Count = 0 Then Exit Sub
 
         ' The loop compares only the HH:mm text, so the range may cross midnight: 06:00 to 03:00
         ' gives 21 hours of 15-minute rows, that is 84 rows. Hasta must fall on a 15-minute step

@@ -55,6 +55,12 @@ Public Class PrincipalTests
         Assert.Equal("Comedor", principal.lbl_salon.Text)
         Assert.Equal({"Mesa 1", "Mesa 2", "Mesa 3"}, principal.gridDetalles.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
         Assert.Equal("Elena Gil", principal.gridDetalles.Rows(Fila(principal, "21:30")).Cells(1).Value)
+        ' A room with no table in order shows an empty grid, and touching it does nothing.
+        datos.GrabacionBD("UPDATE salonesmesas SET orden = 0 WHERE codsalon = 2")
+        CType(principal.PanelTactilSalones.Controls(0).Controls(0), Button).PerformClick()
+        Assert.Equal(0, principal.gridDetalles.ColumnCount)
+        Lanzar(principal.gridDetalles, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+        Lanzar(principal.gridDetalles, "OnDoubleClick", EventArgs.Empty)
         principal.Close()
     End Sub
 
@@ -163,8 +169,13 @@ Public Class PrincipalTests
 
         principal.btnWhatsapp.Valor = True
         Tocar(principal, "14:00", 0)
+        ' The lupa's query is hidden, so its diners are set here.
+        principal.lbl_comensales.Text = "4"
+        Responder(Sub() principal.btnReenviar.PerformClick(), Function(d) DialogResult.Cancel)
+        Assert.False(CBool(Valor(datos, "select confirmacion_whatsapp from R_reserva where id=1")))
         dialogos = Responder(Sub() principal.btnReenviar.PerformClick(), Function(d) DialogResult.OK)
         Assert.Contains("Casa Reservas, le confirma su reserva", TextoDe(dialogos.OfType(Of EnvioMensajes.frmMensaje).Single()))
+        Assert.Contains("para 4 comensales", TextoDe(dialogos.OfType(Of EnvioMensajes.frmMensaje).Single()))
         Assert.True(CBool(Valor(datos, "select confirmacion_whatsapp from R_reserva where id=1")))
         principal.Close()
     End Sub
@@ -220,8 +231,12 @@ Public Class PrincipalTests
     Sub ListaDelDia_ColumnaMensajeAbreElMensajeConElTelefonoDeLaFila()
         Dim principal = Abrir()
         principal.cmdVerLista.PerformClick()
-        Dim dialogos = Responder(Sub() Lanzar(principal.gridCitas, "OnCellClick", New DataGridViewCellEventArgs(principal.gridCitas.Columns("colMensaje").Index, 1)), Function(d) DialogResult.OK)
+        Dim pulsar = Sub() Lanzar(principal.gridCitas, "OnCellClick", New DataGridViewCellEventArgs(principal.gridCitas.Columns("colMensaje").Index, 1))
+        Responder(pulsar, Function(d) DialogResult.Cancel)
+        Assert.True(IsDBNull(Valor(datos, "select mensaje_enviado from reservas where codigo=2")))
+        Dim dialogos = Responder(pulsar, Function(d) DialogResult.OK)
         Assert.StartsWith("600333444", TextoDe(dialogos.OfType(Of EnvioMensajes.frmMensaje).Single()))
+        Assert.True(CBool(Valor(datos, "select mensaje_enviado from reservas where codigo=2")))
         principal.Close()
     End Sub
 
