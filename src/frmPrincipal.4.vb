@@ -96,7 +96,8 @@ Partial Public Class frmPrincipal
         If gridDetalles.CurrentCell Is Nothing Then Exit Sub
         Dim fila As Integer = gridDetalles.CurrentCell.RowIndex
         Dim col As Integer = gridDetalles.CurrentCell.ColumnIndex
-        ' The row header Tag carries the row's date. A row with an empty Tag opens nothing.
+        ' The row header Tag carries the row's hour; the grid shows the selected day. A row with an
+        ' empty Tag opens nothing.
         fecha = CStr(gridDetalles.Rows(fila).HeaderCell.Tag)
         encabezado = gridDetalles.Columns(col).HeaderText
         ' Column names must be numeric, or CInt throws.
@@ -105,7 +106,7 @@ Partial Public Class frmPrincipal
             If gridDetalles.SelectedCells.Count > 0 Then
                 CargarDatosEnLupa(CStr(gridDetalles.Rows(fila).Cells(col).Tag))
                 If Not (_fecha_Selecionada > Now) Then
-                    If Format(fecha, "yyyyMMdd") < Format(Now, "yyyyMMdd") Then
+                    If Format(_fecha_Selecionada, "yyyyMMdd") < Format(Now, "yyyyMMdd") Then
                         ' This notice is informational only. The booking form still opens
                         ' afterwards.
                         Dim respuesta As MsgBoxResult = MsgBox("La fecha seleccionada ya ha pasado.", MsgBoxStyle.Information, "Aviso")
@@ -292,14 +293,18 @@ Partial Public Class frmPrincipal
         Dim stringSql As String = PROVIDER_EXCEL & Application.StartupPath & "\DatosGestion.mdb"
         Dim conexion As New OleDbConnection(stringSql)
         conexion.Open()
-        Dim objConexion As New ConexionNet(conexion)
-        Dim drDatos As DataTableReader = objConexion.ConsultaBD_DataTableReader("Select * from empresa;")
-        ' Only the first row of empresa is read. With no rows, both outputs stay empty.
-        If drDatos.Read Then
-            disco = drDatos("disco")
-            procesador = drDatos("procesador")
-        End If
-        conexion.Close()
+        Try
+            Dim objConexion As New ConexionNet(conexion)
+            Dim drDatos As DataTableReader = objConexion.ConsultaBD_DataTableReader("Select * from empresa;")
+            ' Only the first row of empresa is read. With no rows, both outputs stay empty.
+            If drDatos.Read Then
+                disco = drDatos("disco")
+                procesador = drDatos("procesador")
+            End If
+            drDatos.Close()
+        Finally
+            conexion.Close()
+        End Try
     End Sub
 
     ''' <summary>
