@@ -8,12 +8,6 @@ Partial Public Class frmPrincipal
 
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' WithEvents lets any method that names one of these fields in a Handles clause receive that
-    ''' control's events. Assigning another control to the field moves those handlers to the new
-    ''' instance, and setting it to Nothing detaches them. Friend makes every field reachable from
-    ''' anywhere in the assembly, so renaming or retyping one affects all code there that uses it.
-    ''' </summary>
     Friend WithEvents PanelFondo As System.Windows.Forms.Panel
     Friend WithEvents PanelSuperior As System.Windows.Forms.Panel
     Friend WithEvents Bandera As System.Windows.Forms.PictureBox
