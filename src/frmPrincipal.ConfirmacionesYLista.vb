@@ -13,7 +13,7 @@ Partial Public Class frmPrincipal
     Private nombre_restaurante As String
     Private nombre_restaurante_salon As String
     Private nombre_reserva As String
-    Private buscar_bloque_enviar_mobile As String
+    Private mensaje_movil_bloqueo As String
     Private hora_reserva As String
     Private comentarios_reserva As String
     Private telefono_reserva As String
@@ -22,8 +22,8 @@ Partial Public Class frmPrincipal
     Private dias As String
     Private IdCliente As Long
     Private email As String
-    Private mensaje_correo_mobile As String = ""
-    Private mensaje_correo_mobile_final As String = ""
+    Private cabecera_correo As String = ""
+    Private pie_correo As String = ""
     Private IdEstadoReserva As Long
     Private numReserva As Long
     Private formatoFecha As String = "\#MM\/dd\/yyyy\#"
@@ -54,14 +54,14 @@ Partial Public Class frmPrincipal
 
         ' Or evaluates both sides, so TieneCorreoCliente always runs and may set IdCliente, which
         ' the chat branch below passes on.
-        If comprobarClienteEstaEnBD(lbl_telefono.Text) = True Or TieneCorreoCliente(_telefonoLupaReserva) = True Then
+        If comprobarClienteEstaEnBD(lbl_telefono.Text) = True Or TieneCorreoCliente(_correoLupaReserva) = True Then
 
             ' The message builders read nombre_restaurante_salon, nombre_reserva and
-            ' buscar_bloque_enviar_mobile, so these must be loaded from opciones_usuario first.
+            ' mensaje_movil_bloqueo, so these must be loaded from opciones_usuario first.
             RellenarVariables()
 
             If btnConfirmacionReserva.Valor = True And tieneCorreo() = True Then
-                Dim correo As New ServicioCorreos.EnviarCorreo(_conn, nombre_restaurante_salon, nombre_restaurante_salon & " - " & _fecha_Selecionada.ToShortDateString, generarMensajeCorreo(), _telefonoLupaReserva, Nothing, "Su Reserva", "Reserva")
+                Dim correo As New ServicioCorreos.EnviarCorreo(_conn, nombre_restaurante_salon, nombre_restaurante_salon & " - " & _fecha_Selecionada.ToShortDateString, generarMensajeCorreo(), _correoLupaReserva, Nothing, "Su Reserva", "Reserva")
 
                 IdEstadoReserva = correo.EnviarSendGrid()
                 _conn.Update_BD_Local("R_reserva", "confirmacion_correo", "", False, "id=" & _reserva_MostrandoLupa, False, "", "", "", -1)
@@ -75,14 +75,14 @@ Partial Public Class frmPrincipal
                 ' ShowDialog blocks, so the flag is written only after the dialog closes, and only
                 ' when the message was sent.
                 If retorno = System.Windows.Forms.DialogResult.OK Then
-                    Dim retorno1 As Integer = _conn.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & _reserva_MostrandoLupa, False, "", "", "", -1)
+                    _conn.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & _reserva_MostrandoLupa, False, "", "", "", -1)
                 End If
 
             End If
 
             fr_lupa.Visible = False
 
-            deshabilitarHabilatarBotones(True)
+            deshabilitarHabilitarBotones(True)
         Else
             If btnWhatsapp.Valor = True Then
 
@@ -91,7 +91,7 @@ Partial Public Class frmPrincipal
                 Dim frElegirMensaje As New EnvioMensajes.frmMensaje(conexion, disco_global, proc_global, objRedimensionar, idioma_programa, -1, montarMensajeConfirmacion(), lbl_telefono.Text)
                 Dim retorno As DialogResult = frElegirMensaje.ShowDialog
                 If retorno = System.Windows.Forms.DialogResult.OK Then
-                    Dim retorno1 As Integer = _conn.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & _reserva_MostrandoLupa, False, "", "", "", -1)
+                    _conn.Update_BD_Local("R_reserva", "confirmacion_whatsapp", "", False, "id=" & _reserva_MostrandoLupa, False, "", "", "", -1)
                 End If
 
             Else
@@ -160,7 +160,7 @@ Partial Public Class frmPrincipal
             notas = IIf(IsDBNull(mydtr("notas")), "", mydtr("notas"))
             hora_reserva = IIf(IsDBNull(mydtr("hora_reserva")), "", mydtr("hora_reserva"))
             comentarios_reserva = IIf(IsDBNull(mydtr("comentarios_reserva")), "", mydtr("comentarios_reserva"))
-            buscar_bloque_enviar_mobile = IIf(IsDBNull(mydtr("mensaje_movil_bloqueo")), "", mydtr("mensaje_movil_bloqueo"))
+            mensaje_movil_bloqueo = IIf(IsDBNull(mydtr("mensaje_movil_bloqueo")), "", mydtr("mensaje_movil_bloqueo"))
             meses = IIf(IsDBNull(mydtr("meses")), "", mydtr("meses"))
             dias = IIf(IsDBNull(mydtr("dias")), "", mydtr("dias"))
         End While
@@ -177,18 +177,18 @@ Partial Public Class frmPrincipal
 
         ' The template wrap is used only when both header and footer are non-empty; otherwise a
         ' plain body is sent, with the salon name in the heading.
-        If mensaje_correo_mobile_final.Length > 0 And mensaje_correo_mobile.Length > 0 Then
+        If pie_correo.Length > 0 And cabecera_correo.Length > 0 Then
 
-            Msg = "<h3>" & buscar_bloque_enviar_mobile & "</h3>" & "<br>" & " Estimado/a " & nombre_reserva & " le confirmamos la reserva, indicada más abajo. " &
+            Msg = "<h3>" & mensaje_movil_bloqueo & "</h3>" & "<br>" & " Estimado/a " & nombre_reserva & " le confirmamos la reserva, indicada más abajo. " &
                   "<br><br> La reserva queda registrada a nombre de " & lbl_nombre.Text & " para el día " & _fecha_Selecionada.ToShortDateString & "  a las " & lbl_hora.Text & ", para " & lbl_comensales.Text & " comensales. <br><br> Reciba un cordial saludo.<br><br>"
 
             ' The result is header, then body, then footer. The body ends with extra line breaks
             ' so it stays apart from the footer.
-            Msg = mensaje_correo_mobile & Msg & mensaje_correo_mobile_final
+            Msg = cabecera_correo & Msg & pie_correo
 
         Else
 
-            Msg = "<h3>" & nombre_restaurante_salon & " - " & buscar_bloque_enviar_mobile & "</h3>" & "<br>" & " Estimado/a " & nombre_reserva & " le confirmamos la reserva, indicada más abajo. " &
+            Msg = "<h3>" & nombre_restaurante_salon & " - " & mensaje_movil_bloqueo & "</h3>" & "<br>" & " Estimado/a " & nombre_reserva & " le confirmamos la reserva, indicada más abajo. " &
                   "<br><br> La reserva queda registrada a nombre de " & lbl_nombre.Text & " para el día " & _fecha_Selecionada.ToShortDateString & "  a las " & lbl_hora.Text & ", para " & lbl_comensales.Text & " comensales. <br><br> Reciba un cordial saludo."
 
         End If
@@ -213,9 +213,9 @@ Partial Public Class frmPrincipal
             If File.Exists(Application.StartupPath & "\" & carpeta & "\cabecera.html") And File.Exists(Application.StartupPath & "\" & carpeta & "\pie.html") Then
                 If mydtr("tipo_plantilla") = 4 Then
                     Dim ruta As String = Application.StartupPath & "\" & carpeta & "\cabecera.html"
-                    mensaje_correo_mobile = File.ReadAllText(ruta)
+                    cabecera_correo = File.ReadAllText(ruta)
                     ruta = Application.StartupPath & "\" & carpeta & "\pie.html"
-                    mensaje_correo_mobile_final = File.ReadAllText(ruta)
+                    pie_correo = File.ReadAllText(ruta)
                 End If
             End If
         End If

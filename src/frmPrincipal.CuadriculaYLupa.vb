@@ -13,18 +13,18 @@ Partial Public Class frmPrincipal
     Dim _horaSelecCorrectamente As Boolean
     Dim _salon As String
     Dim _NumReservasSinWhatsapp As Long
-    Dim _telefonoLupaReserva As String = ""
+    Dim _correoLupaReserva As String = ""
     Dim _numReservasConfirmadas As Long
     Dim _numReservasSinConfirmar As Long
     Dim _reserva_MostrandoLupa As Long
-    Dim _controlPruebas As Boolean
+    Dim _animandoBorrado As Boolean
     Dim _Panel_eliminarReserva As Panel
     Dim _ubicacionInicialPanelLupa As Point
     Dim _ubicacionFinalPanelLupa As Point
     Dim _PendienteYPanelLupaBorrada As Double
     Dim _ordenadaOrigen_ReservaBorrada As Double
     Dim _PasoX_Eliminar As Integer
-    Dim _tmgReserva As Size
+    Dim _tamañoPanelBorrado As Size
     Dim _Conexion As OleDbConnection
     Dim _gestorRedimensionarNet As RedimensionarNet
     Dim _ColoresNet As ColorearNet
@@ -145,31 +145,31 @@ Partial Public Class frmPrincipal
         Dim hora As String
         Dim turno As String
         Dim salon As Integer
-        Dim filaOculta As Integer
-        Dim columnaOculta As Integer
+        Dim fila As Integer
+        Dim columna As Integer
         Dim numreserva As String
 
 
         ' A room with no tables has no cell to touch.
         If gridDetalles.CurrentCell Is Nothing Then Exit Sub
-        filaOculta = gridDetalles.CurrentCell.RowIndex
-        columnaOculta = gridDetalles.CurrentCell.ColumnIndex
-        hora = gridDetalles.Rows(filaOculta).HeaderCell.Tag
-        turno = gridDetalles.Columns(columnaOculta).HeaderText
-        salon = gridDetalles.Columns(columnaOculta).Name
+        fila = gridDetalles.CurrentCell.RowIndex
+        columna = gridDetalles.CurrentCell.ColumnIndex
+        hora = gridDetalles.Rows(fila).HeaderCell.Tag
+        turno = gridDetalles.Columns(columna).HeaderText
+        salon = gridDetalles.Columns(columna).Name
         ' Rows whose header cell has no hour in its Tag do not react to clicks.
         If hora <> "" Then
 
             If gridDetalles.SelectedCells.Count > 0 Then
                 ' A cell with no Tag is a free slot and opens the new-booking form. Otherwise the
                 ' Tag holds the booking number shown in the lupa panel.
-                If gridDetalles.Rows(filaOculta).Cells(columnaOculta).Tag Is Nothing Then
+                If gridDetalles.Rows(fila).Cells(columna).Tag Is Nothing Then
                     ' Future dates skip the time check. For today or past dates, the message only
                     ' informs the user; the booking form opens either way.
                     If _fecha_Selecionada > Date.Now Then
                     Else
                         If Format(hora, MensajesResx.Texto9135) < Format(Date.Now, MensajesResx.Texto9135) Then
-                            Dim resultado As MsgBoxResult = MsgBox(MensajesResx.Texto14616,
+                            MsgBox(MensajesResx.Texto14616,
                                     MsgBoxStyle.Information, MensajesResx.Texto14756)
                         End If
                     End If
@@ -183,8 +183,8 @@ Partial Public Class frmPrincipal
                         CargarReservas()
                     End If
                 Else
-                    _reserva_MostrandoLupa = gridDetalles.Rows(filaOculta).Cells(columnaOculta).Tag
-                    CargarDatosEnLupa(gridDetalles.Rows(filaOculta).Cells(columnaOculta).Tag)
+                    _reserva_MostrandoLupa = gridDetalles.Rows(fila).Cells(columna).Tag
+                    CargarDatosEnLupa(gridDetalles.Rows(fila).Cells(columna).Tag)
                     MostrarLupaReserva()
 
                 End If
@@ -200,11 +200,11 @@ Partial Public Class frmPrincipal
         fr_lupa.Visible = True
         ' The grid and shift buttons stay disabled while the lupa panel is open. They are enabled
         ' again when it is closed or a booking is deleted.
-        deshabilitarHabilatarBotones(False)
+        deshabilitarHabilitarBotones(False)
 
     End Sub
 
-    Sub deshabilitarHabilatarBotones(ByVal habilitar As Boolean)
+    Sub deshabilitarHabilitarBotones(ByVal habilitar As Boolean)
         gridDetalles.Enabled = habilitar
         btnHorarioTodos.Enabled = habilitar
         btnHorarioDesayuno.Enabled = habilitar
@@ -240,11 +240,11 @@ Partial Public Class frmPrincipal
             _numReservasSinConfirmar = IIf(IsDBNull(busquedaDatosReserva.Item(MensajesResx.Texto9591)),
                                                0, busquedaDatosReserva.Item(MensajesResx.Texto9591))
             btnReenviar.Text = MensajesResx.Texto14799 & _numReservasConfirmadas + _numReservasSinConfirmar & MensajesResx.Texto5773
-            ' A null field becomes an empty string. The same value is kept in _telefonoLupaReserva
+            ' A null field becomes an empty string. The same value is kept in _correoLupaReserva
             ' and shown in lbl_Correo.
-            _telefonoLupaReserva = IIf(IsDBNull(busquedaDatosReserva.Item(MensajesResx.Texto6786)),
+            _correoLupaReserva = IIf(IsDBNull(busquedaDatosReserva.Item(MensajesResx.Texto6786)),
                                             "", busquedaDatosReserva.Item(MensajesResx.Texto6786))
-            lbl_Correo.Text = _telefonoLupaReserva
+            lbl_Correo.Text = _correoLupaReserva
         End If
         ' The reader is closed whether or not a row was read.
         busquedaDatosReserva.Close()
@@ -290,20 +290,20 @@ Partial Public Class frmPrincipal
 
     End Function
 
-    Private Sub bt_cancelar_lupar_Click(sender As Object, e As EventArgs) Handles btnSalirLupa.Click
+    Private Sub btnSalirLupa_Click(sender As Object, e As EventArgs) Handles btnSalirLupa.Click
         fr_lupa.Visible = False
-        deshabilitarHabilatarBotones(True)
+        deshabilitarHabilitarBotones(True)
     End Sub
 
-    Private Sub btn_borrar_reserva_Click(sender As Object, e As EventArgs) Handles btnBorrarReserva.Click
+    Private Sub btnBorrarReserva_Click(sender As Object, e As EventArgs) Handles btnBorrarReserva.Click
 
-        Dim filaOculta As Integer
-        Dim columnaOculta As Integer
+        Dim fila As Integer
+        Dim columna As Integer
         Dim numreserva As String
         Dim Salon As String
-        filaOculta = gridDetalles.CurrentCell.RowIndex
-        columnaOculta = gridDetalles.CurrentCell.ColumnIndex
-        numreserva = gridDetalles.Rows(filaOculta).Cells(columnaOculta).Tag
+        fila = gridDetalles.CurrentCell.RowIndex
+        columna = gridDetalles.CurrentCell.ColumnIndex
+        numreserva = gridDetalles.Rows(fila).Cells(columna).Tag
         Salon = _salon
 
         Dim resultadoBorrado As MsgBoxResult = MsgBox(MensajesResx.Texto14820 &
@@ -312,8 +312,8 @@ Partial Public Class frmPrincipal
         If resultadoBorrado = MsgBoxResult.Yes Then
             ' The row is deleted in the database before any animation starts. The grid still shows
             ' the booking until CargarReservas runs once the panel has reached the bin (tmrEsperaBorrar).
-            borrarReserva(gridDetalles.Rows(filaOculta).Cells(columnaOculta).Tag.ToString)
-            fr_borrando.Size = _tmgReserva
+            borrarReserva(gridDetalles.Rows(fila).Cells(columna).Tag.ToString)
+            fr_borrando.Size = _tamañoPanelBorrado
             fr_borrando.BringToFront()
             lbl_TelefonoBorrar.Text = lbl_telefono.Text
             fr_borrando.Location = fr_lupa.Location
@@ -336,14 +336,14 @@ Partial Public Class frmPrincipal
                 ' panel arrives above the icon rather than over it.
                 _ubicacionFinalPanelLupa.Y = cmdEliminar.Top - .Height / 2
 
-                _controlPruebas = True
+                _animandoBorrado = True
 
                 CalcularTrayectoriaBorrado()
 
             End With
 
             ' Controls are re-enabled at once, while the deletion panel may still be moving.
-            deshabilitarHabilatarBotones(True)
+            deshabilitarHabilitarBotones(True)
         End If
     End Sub
 
@@ -367,8 +367,8 @@ Partial Public Class frmPrincipal
     End Sub
 
     Sub borrarReserva(ByVal numReserva As String)
-        Dim Insertar As String = MensajesResx.Texto14900 & numReserva
-        _conn.GrabacionBD(Insertar)
+        Dim sqlBorrado As String = MensajesResx.Texto14900 & numReserva
+        _conn.GrabacionBD(sqlBorrado)
 
     End Sub
 
@@ -386,7 +386,7 @@ Partial Public Class frmPrincipal
 
     End Sub
 
-    Private Sub Botones24Horas_Click(sender As Object, e As EventArgs) Handles btnAmPm.Click
+    Private Sub btnAmPm_Click(sender As Object, e As EventArgs) Handles btnAmPm.Click
 
         ' Flips the clock format flag read by tmrHora_Tick and reloads the bookings.
         If _horaSelecCorrectamente = False Then
@@ -444,7 +444,7 @@ Partial Public Class frmPrincipal
             ' The account setup dialog opens only when the Texto15357 query returns no row.
             If tieneCorreo() = False Then
                 Dim ConfiguraciónCuenta As New ServicioCorreos.FrmAltaServicio(conexion, _posicionXTactil, _posicionYTactil, disco_global, proc_global)
-                Dim respuesta = ConfiguraciónCuenta.ShowDialog()
+                ConfiguraciónCuenta.ShowDialog()
             End If
 
 

@@ -14,7 +14,7 @@ Partial Public Class frmPrincipal
     Dim password_global As String
     Dim IdReserva As Long
     Dim email_global As String
-    Dim Activo As Long
+    Dim EstadoCorreo As Long
     Dim IdReservaMover As Long
     Dim moviendo As Boolean
     Dim pnlPendiente As Panel
@@ -50,27 +50,27 @@ Partial Public Class frmPrincipal
             If gridCitas.Columns("colMensaje").Index = e.ColumnIndex Then
                 Dim telefono As String = CStr(gridCitas.Rows(e.RowIndex).Cells("colTelefono").Value)
                 _reserva_MostrandoLupa = CLng(gridCitas.Rows(e.RowIndex).Cells("colIdReserva").Value)
-                CargarDatosEnLupa(CStr(_reserva_MostrandoLupa))
+                CargarDatosEnLupa(_reserva_MostrandoLupa)
                 RellenarVariables()
                 Dim frmMsg As New EnvioMensajes.frmMensaje(conexion, disco_global, proc_global, objRedimensionar, idioma_programa, CInt(IdReserva), montarMensajeConfirmacion(), telefono)
                 Dim resultado As DialogResult = frmMsg.ShowDialog()
                 ' The booking is marked as messaged only when the message was sent.
                 If resultado = System.Windows.Forms.DialogResult.OK Then
-                    Dim filas As Integer = _conn.Update_BD_Local("reservas", "mensaje_enviado = True", "", False, "IdReserva = " & CStr(_reserva_MostrandoLupa), False, "", "", "", -1L)
+                    _conn.Update_BD_Local("reservas", "mensaje_enviado = True", "", False, "IdReserva = " & _reserva_MostrandoLupa, False, "", "", "", -1L)
                 End If
             ElseIf gridCitas.Columns("colCorreo").Index = e.ColumnIndex Then
                 email_global = CStr(gridCitas.Rows(e.RowIndex).Cells("colEmail").Value)
                 _reserva_MostrandoLupa = CLng(gridCitas.Rows(e.RowIndex).Cells("colIdReserva").Value)
-                CargarDatosEnLupa(CStr(_reserva_MostrandoLupa))
+                CargarDatosEnLupa(_reserva_MostrandoLupa)
                 ' A usable address sends straight away. Otherwise the user may pick one, and only
                 ' an OK result continues.
                 If EsEmailValido(email_global) Then
                     RellenarVariables()
                     If tieneCorreo() Then
                         Dim correo As New ServicioCorreos.EnviarCorreo(_conn, nombre_restaurante_salon, nombre_restaurante_salon & " - " & _fecha_Selecionada.ToShortDateString(), generarMensajeCorreo(), email_global, Nothing, "Remitente", "remitente@example.com")
-                        Activo = correo.EnviarSendGrid()
+                        EstadoCorreo = correo.EnviarSendGrid()
                         ' The flag is written whatever value EnviarSendGrid returned.
-                        Dim filasCorreo As Integer = _conn.Update_BD_Local("reservas", "correo_enviado = True", "", False, "IdReserva = " & CStr(_reserva_MostrandoLupa), False, "", "", "", -1L)
+                        _conn.Update_BD_Local("reservas", "correo_enviado = True", "", False, "IdReserva = " & _reserva_MostrandoLupa, False, "", "", "", -1L)
                     End If
                 Else
                     Dim frmBuscar As New frmBuscarEmail(conexion, disco_global, proc_global, idioma_programa)
@@ -80,8 +80,8 @@ Partial Public Class frmPrincipal
                         RellenarVariables()
                         If tieneCorreo() Then
                             Dim correo2 As New ServicioCorreos.EnviarCorreo(_conn, nombre_restaurante_salon, nombre_restaurante_salon & " - " & _fecha_Selecionada.ToShortDateString(), generarMensajeCorreo(), email_global, Nothing, "Remitente", "remitente@example.com")
-                            Activo = correo2.EnviarSendGrid()
-                            _conn.Update_BD_Local("reservas", "correo_enviado = True", "", False, "IdReserva = " & CStr(_reserva_MostrandoLupa), False, "", "", "", -1L)
+                            EstadoCorreo = correo2.EnviarSendGrid()
+                            _conn.Update_BD_Local("reservas", "correo_enviado = True", "", False, "IdReserva = " & _reserva_MostrandoLupa, False, "", "", "", -1L)
                         End If
                     End If
                 End If
@@ -90,34 +90,34 @@ Partial Public Class frmPrincipal
     End Sub
 
     Private Sub gridDetalles_DoubleClick(sender As Object, e As EventArgs) Handles gridDetalles.DoubleClick
-        Dim fecha, encabezado As String
-        Dim columna As Integer
+        Dim hora, encabezado As String
+        Dim mesa As Integer
         ' A room with no tables has no cell to open.
         If gridDetalles.CurrentCell Is Nothing Then Exit Sub
         Dim fila As Integer = gridDetalles.CurrentCell.RowIndex
         Dim col As Integer = gridDetalles.CurrentCell.ColumnIndex
         ' The row header Tag carries the row's hour; the grid shows the selected day. A row with an
         ' empty Tag opens nothing.
-        fecha = CStr(gridDetalles.Rows(fila).HeaderCell.Tag)
+        hora = CStr(gridDetalles.Rows(fila).HeaderCell.Tag)
         encabezado = gridDetalles.Columns(col).HeaderText
         ' Column names must be numeric, or CInt throws.
-        columna = CInt(gridDetalles.Columns(col).Name)
-        If fecha <> "" Then
+        mesa = CInt(gridDetalles.Columns(col).Name)
+        If hora <> "" Then
             If gridDetalles.SelectedCells.Count > 0 Then
                 CargarDatosEnLupa(CStr(gridDetalles.Rows(fila).Cells(col).Tag))
                 If Not (_fecha_Selecionada > Now) Then
                     If Format(_fecha_Selecionada, "yyyyMMdd") < Format(Now, "yyyyMMdd") Then
                         ' This notice is informational only. The booking form still opens
                         ' afterwards.
-                        Dim respuesta As MsgBoxResult = MsgBox("La fecha seleccionada ya ha pasado.", MsgBoxStyle.Information, "Aviso")
+                        MsgBox("La fecha seleccionada ya ha pasado.", MsgBoxStyle.Information, "Aviso")
                     End If
                 End If
-                Dim frmReserva As New frmNuevaReserva(conexion, disco_global, proc_global, idioma_programa, CDate(fecha), _fecha_Selecionada, CStr(lbl_salon.Tag), encabezado, CStr(columna), _reserva_MostrandoLupa)
+                Dim frmReserva As New frmNuevaReserva(conexion, disco_global, proc_global, idioma_programa, CDate(hora), _fecha_Selecionada, CStr(lbl_salon.Tag), encabezado, CStr(mesa), _reserva_MostrandoLupa)
                 Dim resultado As DialogResult = frmReserva.ShowDialog()
                 ' Only an OK result hides the detail panel and reloads the bookings.
                 If resultado = System.Windows.Forms.DialogResult.OK Then
                     fr_lupa.Visible = False
-                    deshabilitarHabilatarBotones(True)
+                    deshabilitarHabilitarBotones(True)
                     CargarReservas()
                 End If
             End If
@@ -125,8 +125,8 @@ Partial Public Class frmPrincipal
     End Sub
 
     Private Sub cmdPlantilla_Click(sender As Object, e As EventArgs) Handles cmdPlantilla.Click
-        Dim frmPlantilla As New ServicioCorreos.frmPlantillaReserva(conexion, Me.Width, CDbl(Me.Height), disco_global, proc_global)
-        Dim resultado As DialogResult = frmPlantilla.ShowDialog()
+        Dim frmPlantilla As New ServicioCorreos.frmPlantillaReserva(conexion, Me.Width, Me.Height, disco_global, proc_global)
+        frmPlantilla.ShowDialog()
     End Sub
 
     Private Sub cmdDiaSiguiente_Click(sender As Object, e As EventArgs) Handles cmdDiaSiguiente.Click
@@ -143,10 +143,10 @@ Partial Public Class frmPrincipal
     End Sub
 
     Private Sub tmrMovimiento_Tick(sender As Object, e As EventArgs) Handles tmrMovimiento.Tick
-        ' And binds tighter than Or, so this reads (moving right and past PunToca.X) or (moving
-        ' left and past it). Until then the panel travels along a straight line.
+        ' And binds tighter than Or, so this reads (moving right and past
+        ' _ubicacionFinalPanelLupa.X) or (moving left and past it). Until then the panel travels along a straight line.
         If _PasoX_Eliminar > 0 And _Panel_eliminarReserva.Left > _ubicacionFinalPanelLupa.X Or _PasoX_Eliminar < 0 And _Panel_eliminarReserva.Left < _ubicacionFinalPanelLupa.X Then
-            If _controlPruebas Then
+            If _animandoBorrado Then
                 ' Each tick takes 4 px of width and 1 of height, and Top moves down 1, so the
                 ' bottom edge stays put while the panel shrinks.
                 _Panel_eliminarReserva.Width = _Panel_eliminarReserva.Width - 4
@@ -157,17 +157,17 @@ Partial Public Class frmPrincipal
                 ' the delete button and reload.
                 If _Panel_eliminarReserva.Height <= 0 Or _Panel_eliminarReserva.Width <= 0 Then
                     tmrMovimiento.Enabled = False
-                    _controlPruebas = False
+                    _animandoBorrado = False
                     tmrEsperaBorrar.Enabled = True
                     _Panel_eliminarReserva.Visible = False
                 End If
             Else
                 tmrMovimiento.Enabled = False
-                _controlPruebas = False
+                _animandoBorrado = False
             End If
         Else
-            ' Top follows y = pendiente * x + varianza. For example, with pendiente 0.5, varianza
-            ' 10 and Left 100, Top becomes 60.
+            ' Top follows y = _PendienteYPanelLupaBorrada * x + _ordenadaOrigen_ReservaBorrada. For
+            ' example, with slope 0.5, intercept 10 and Left 100, Top becomes 60.
             _Panel_eliminarReserva.Left = _Panel_eliminarReserva.Left + _PasoX_Eliminar
             _Panel_eliminarReserva.Top = CInt(_PendienteYPanelLupaBorrada * _Panel_eliminarReserva.Left + _ordenadaOrigen_ReservaBorrada)
         End If
@@ -180,7 +180,7 @@ Partial Public Class frmPrincipal
         cmdEliminar.Visible = False
         tmrEsperaBorrar.Enabled = False
         CargarReservas()
-        _controlPruebas = False
+        _animandoBorrado = False
     End Sub
 
     ''' <summary>
@@ -239,7 +239,7 @@ Partial Public Class frmPrincipal
 
     Sub AbroConexionInformes()
         Dim stringSql As String
-        stringSql = PROVIDER_EXCEL & Application.StartupPath & "\DatosGestion.mdb"
+        stringSql = PROVIDER_ACCESS & Application.StartupPath & "\DatosGestion.mdb"
         conexionLocal = New OleDbConnection(stringSql)
 
     End Sub
@@ -259,7 +259,7 @@ Partial Public Class frmPrincipal
             Try
                 Dim nombre As String = openFileDialog1.FileName
                 If (nombre.Length > 0) Then
-                    stringSql = PROVIDER_EXCEL & nombre
+                    stringSql = PROVIDER_ACCESS & nombre
                     conexion = New OleDbConnection(stringSql)
                     Try
 
@@ -271,7 +271,7 @@ Partial Public Class frmPrincipal
 
                 End If
             Catch Ex2 As Exception
-                Dim dlg As System.Windows.Forms.DialogResult = MessageBox.Show("No se puede leer el archivo desde el disco: " & Ex2.Message)
+                MessageBox.Show("No se puede leer el archivo desde el disco: " & Ex2.Message)
             End Try
         Else
         End If
@@ -290,7 +290,7 @@ Partial Public Class frmPrincipal
     Public Sub ObtenerDisco_Procesador(ByRef disco As String, ByRef procesador As String)
         disco = ""
         procesador = ""
-        Dim stringSql As String = PROVIDER_EXCEL & Application.StartupPath & "\DatosGestion.mdb"
+        Dim stringSql As String = PROVIDER_ACCESS & Application.StartupPath & "\DatosGestion.mdb"
         Dim conexion As New OleDbConnection(stringSql)
         conexion.Open()
         Try

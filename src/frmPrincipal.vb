@@ -12,9 +12,9 @@ Partial Public Class frmPrincipal
     Friend WithEvents objPanel_salones As PanelTactil2017.ObjetoPanel
 
     ' The Jet provider prefix of a connection string; the file name follows it.
-    Const PROVIDER_EXCEL As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source="
+    Const PROVIDER_ACCESS As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source="
     Dim _directorioPrincipal As String
-    Dim _USCMySqlConexionGestion As String
+    Dim _nombreBD As String
     Dim _fechaguardar As Date
     Dim verHoras As Boolean
     Dim _minut_cambio As Integer
@@ -34,7 +34,7 @@ Partial Public Class frmPrincipal
 
         _directorioPrincipal = disco & proc
         AbroConexionInformes()
-        _USCMySqlConexionGestion = obtenerNombreBD()
+        _nombreBD = obtenerNombreBD()
 
         ' lanzarPrincipal runs last, after the connection, colours, language and directory have
         ' been set.
@@ -54,7 +54,7 @@ Partial Public Class frmPrincipal
         _directorioPrincipal = disco_global & proc_global
         AbroConexionInformes()
 
-        _USCMySqlConexionGestion = obtenerNombreBD()
+        _nombreBD = obtenerNombreBD()
 
         Dim rs As DataTableReader
         Dim ssql As String
@@ -119,7 +119,7 @@ Partial Public Class frmPrincipal
         PantallaInicial()
 
         Label2.BackColor = _ColoresNet.ObtenerColor_Foco
-        _tmgReserva = fr_borrando.Size
+        _tamañoPanelBorrado = fr_borrando.Size
     End Sub
 
     Public Sub PantallaInicial()
@@ -172,17 +172,17 @@ Partial Public Class frmPrincipal
         sql = "Select * From Salones where Visible=true order by orden"
         rs = _conn.ConsultaBD_DataTableReader(sql)
 
-        Dim dia As Color
+        Dim colorSalon As Color
         While rs.Read
             If rs("color").ToString.Length > 0 Then
-                ' Alpha is forced to 255 so the button is opaque. When "color" is empty, dia keeps
+                ' Alpha is forced to 255 so the button is opaque. When "color" is empty, colorSalon keeps
                 ' the previous room's colour. For the first room it stays Color.Empty, which
                 ' CrearObjetoPanel turns into Transparent.
-                dia = Color.FromArgb(255, Color.FromArgb(rs("colorbase")))
+                colorSalon = Color.FromArgb(255, Color.FromArgb(rs("colorbase")))
             End If
 
             Dim c = New Salon(rs("codigo"), rs("Nombre"), "", rs("Plazas"), rs("color"), rs("descripcion"), rs("Visible"))
-            objPanel_salones = CrearObjetoPanel(c, rs("Nombre"), "", _ColoresNet.ObtenerColor_MarcoBoton, colorLetraOptimo, dia, rs("descripcion"), True, 20, FontStyle.Bold)
+            objPanel_salones = CrearObjetoPanel(c, rs("Nombre"), "", _ColoresNet.ObtenerColor_MarcoBoton, colorLetraOptimo, colorSalon, rs("descripcion"), True, 20, FontStyle.Bold)
             AddHandler objPanel_salones.ClickBoton, AddressOf objPanel_salones_Click
 
             listaObj.Add(objPanel_salones)
@@ -203,9 +203,7 @@ Partial Public Class frmPrincipal
     End Sub
     Sub objPanel_salones_Click(sender As Object, contenedor As PanelTactil2017.ObjetoPanel) Handles objPanel_salones.ClickBoton
         Dim codsalon As String = ""
-        Dim dia As New PanelTactil2017.ObjetoPanel
-        dia = contenedor
-        Dim salon As Salon = CType(dia.Valor, Salon)
+        Dim salon As Salon = CType(contenedor.Valor, Salon)
         If contenedor IsNot Nothing Then
             codsalon = salon.codigo
             _salon = salon.nombre
@@ -340,7 +338,7 @@ Partial Public Class frmPrincipal
     ''' Numbers 1 to 9 get distinct colours. Every other number, including the tenth reservation and
     ''' beyond, gets AliceBlue.
     ''' </summary>
-    Private Function elegirtColor(ByVal n As Integer) As Color
+    Private Function elegirColor(ByVal n As Integer) As Color
         If n = 1 Then Return Color.LightBlue
 
         If n = 2 Then Return Color.LightGoldenrodYellow
@@ -367,7 +365,7 @@ Partial Public Class frmPrincipal
     Sub mostrarReserva(ByVal columna As Integer, ByVal ifila As Integer, ByVal contacto As String, ByVal telefono As String, ByVal comensales As String, ByVal numReserva As String, ByVal Numcolor As Integer)
         Dim colorReserva As Color, nombrecontacto As String
         nombrecontacto = ""
-        colorReserva = elegirtColor(Numcolor)
+        colorReserva = elegirColor(Numcolor)
         gridDetalles.Rows(ifila).Cells(columna).Tag = numReserva
         gridDetalles.Rows(ifila).Cells(columna).Style.BackColor = colorReserva
         gridDetalles.Rows(ifila).Cells(columna).Value = telefono
