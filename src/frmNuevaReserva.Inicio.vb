@@ -6,10 +6,10 @@ Imports EnvioMensajes
 Partial Public Class frmNuevaReserva
     Inherits System.Windows.Forms.Form
 
-    Private cnEnvioMensajes_BD2017 As OleDbConnection
+    Private conexionBD As OleDbConnection
     Private conexionInformes As OleDbConnection
-    Private util As RedimensionarNet
-    Private jCEN As UtilidadesNet.ColorearNet
+    Private redimensionador As RedimensionarNet
+    Private coloreador As UtilidadesNet.ColorearNet
 
     Dim disco, proc, nomDisco As String
     Dim altoform As Double
@@ -59,13 +59,13 @@ Partial Public Class frmNuevaReserva
     Public Sub New(ByVal conexion As OleDbConnection, ByVal disco As String, ByVal proc As String, ByVal idiomaTrad As String, ByVal _hora As DateTime, ByVal _fecha As DateTime, ByVal _codsalon As String, ByVal _numMesa As String, ByVal _mesa As String, ByVal _codigoReserva As Long)
 
         ' Uses the caller's connection instead of opening a new one.
-        cnEnvioMensajes_BD2017 = conexion
-        oConexion = New UtilidadesNet.ConexionNet(cnEnvioMensajes_BD2017)
+        conexionBD = conexion
+        oConexion = New UtilidadesNet.ConexionNet(conexionBD)
         Me.disco = disco
         Me.proc = proc
         ' The colours are keyed by this assembly's name plus the form's full type name.
-        jCEN = New UtilidadesNet.ColorearNet(cnEnvioMensajes_BD2017, Me.disco, Me.proc, System.Reflection.Assembly.GetExecutingAssembly.GetName().Name + "." + Me.GetType.ToString)
-        util = New UtilidadesNet.RedimensionarNet(cnEnvioMensajes_BD2017, Me.disco, Me.proc)
+        coloreador = New UtilidadesNet.ColorearNet(conexionBD, Me.disco, Me.proc, System.Reflection.Assembly.GetExecutingAssembly.GetName().Name + "." + Me.GetType.ToString)
+        redimensionador = New UtilidadesNet.RedimensionarNet(conexionBD, Me.disco, Me.proc)
         idioma = idiomaTrad
 
         nomDisco = Me.disco + Me.proc
@@ -92,10 +92,10 @@ Partial Public Class frmNuevaReserva
         ' "".
         Me.ObtenerDisco_Procesador(disco, proc)
         oConexion = UtilidadesNet.ConexionNet.AbrirConexion
-        cnEnvioMensajes_BD2017 = oConexion._conexion
+        conexionBD = oConexion._conexion
 
-        util = New UtilidadesNet.RedimensionarNet(cnEnvioMensajes_BD2017, disco, proc)
-        jCEN = New UtilidadesNet.ColorearNet(cnEnvioMensajes_BD2017, disco, proc, System.Reflection.Assembly.GetExecutingAssembly.GetName().Name + "." + Me.GetType.ToString)
+        redimensionador = New UtilidadesNet.RedimensionarNet(conexionBD, disco, proc)
+        coloreador = New UtilidadesNet.ColorearNet(conexionBD, disco, proc, System.Reflection.Assembly.GetExecutingAssembly.GetName().Name + "." + Me.GetType.ToString)
         nomDisco = disco + proc
 
         Me.AbroConexionInformes()
@@ -133,14 +133,14 @@ Partial Public Class frmNuevaReserva
 
 
         'Cargamos la configuracion de colores
-        jCEN.ColorearFormulario(Me)
+        coloreador.ColorearFormulario(Me)
 
 
         ' Fills anchoform and altoform with the saved size. The next call scales the form from its
         ' designer size to that saved size.
-        util.ObtenerDimensiones(anchoform, altoform)
+        redimensionador.ObtenerDimensiones(anchoform, altoform)
 
-        util.CambiarTamaño(Me, Me.Width, Me.Height, anchoform, altoform, True)
+        redimensionador.CambiarTamaño(Me, Me.Width, Me.Height, anchoform, altoform, True)
 
 
         ' From here on, the two fields hold the current size, not the saved one.
@@ -150,7 +150,7 @@ Partial Public Class frmNuevaReserva
 
         traducir()
         ' The text colour is read after ColorearFormulario has been applied.
-        Me.colorLetra = jCEN.Obtenercolorletra
+        Me.colorLetra = coloreador.Obtenercolorletra
 
     End Sub
 
@@ -159,7 +159,7 @@ Partial Public Class frmNuevaReserva
         ' Spanish is the form's own language, so no translation is needed for it.
         If idioma <> "ESPAÑOL" Then
             mimultiidioma = New UtilidadesNet.IdiomasNet
-            mimultiidioma.TraducirFormulario(cnEnvioMensajes_BD2017, Me)
+            mimultiidioma.TraducirFormulario(conexionBD, Me)
 
         End If
     End Sub
@@ -196,10 +196,10 @@ Partial Public Class frmNuevaReserva
 
                 If ficheroDatos.Length > 0 Then
                     Dim cadena As String = "Provider=Microsoft.Jet.OLEDB.4.0;Persist Security Info=False;Data Source=" + ficheroDatos
-                    cnEnvioMensajes_BD2017 = New OleDbConnection(cadena)
+                    conexionBD = New OleDbConnection(cadena)
                     ' A failed Open is shown as a database that cannot be opened.
                     Try
-                        cnEnvioMensajes_BD2017.Open()
+                        conexionBD.Open()
                     Catch exc1 As Exception
                         Throw
                     End Try
@@ -215,7 +215,7 @@ Partial Public Class frmNuevaReserva
         Dim cad As String = ""
         ' Keeps the file name up to the first dot, in upper case. For example, "datos.v2.mdb"
         ' gives "DATOS". The connection must be assigned before this is called.
-        cad = Split(Path.GetFileName(cnEnvioMensajes_BD2017.DataSource), ".")(0)
+        cad = Split(Path.GetFileName(conexionBD.DataSource), ".")(0)
         Return UCase(cad)
     End Function
 
@@ -256,7 +256,7 @@ Partial Public Class frmNuevaReserva
         Me.Width = anchoform
         Me.Height = altoform
 
-        util.CambiarTamaño(Me, Me.anchoform, Me.altoform, newWidth, newHeight, True)
+        redimensionador.CambiarTamaño(Me, Me.anchoform, Me.altoform, newWidth, newHeight, True)
 
         ' The size actually reached becomes the baseline for the next resize.
         anchoform = Me.Width

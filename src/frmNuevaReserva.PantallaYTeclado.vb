@@ -177,31 +177,31 @@ Partial Public Class frmNuevaReserva
         ' The focused box becomes the keypad target. Boxes without this handler never receive
         ' keypad input.
         txtControl = CType(tecla, TextBox)
-        txtNroComensales.BackColor = jCEN.ObtenerColor_Foco
+        txtNroComensales.BackColor = coloreador.ObtenerColor_Foco
     End Sub
 
     Private Sub txtNroComensales_LostFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtNroComensales.LostFocus
-        txtNroComensales.BackColor = jCEN.ObtenercolorTextBox
+        txtNroComensales.BackColor = coloreador.ObtenercolorTextBox
     End Sub
 
     Private Sub txtNombre_GotFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtNombre.GotFocus
         txtNombre.SelectAll()
         txtControl = CType(tecla, TextBox)
-        txtNombre.BackColor = jCEN.ObtenerColor_Foco
+        txtNombre.BackColor = coloreador.ObtenerColor_Foco
     End Sub
 
     Private Sub txtNombre_LostFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtNombre.LostFocus
-        txtNombre.BackColor = jCEN.ObtenercolorTextBox
+        txtNombre.BackColor = coloreador.ObtenercolorTextBox
     End Sub
 
     Private Sub txtTelefono_GotFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtTelefono.GotFocus
         txtTelefono.SelectAll()
         txtControl = CType(tecla, TextBox)
-        txtTelefono.BackColor = jCEN.ObtenerColor_Foco
+        txtTelefono.BackColor = coloreador.ObtenerColor_Foco
     End Sub
 
     Private Sub txtTelefono_LostFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtTelefono.LostFocus
-        txtTelefono.BackColor = jCEN.ObtenercolorTextBox
+        txtTelefono.BackColor = coloreador.ObtenercolorTextBox
     End Sub
 
     Private Sub btnAceptar_Click(ByVal tecla As Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
@@ -239,7 +239,7 @@ Partial Public Class frmNuevaReserva
             ' update below runs whatever the dialog returns.
             If _chkSMS = True Then
                 DatosLocal()
-                Dim frmEnviomail As New EnvioMensajes.frmMensaje(cnEnvioMensajes_BD2017, disco, proc, util, idioma, CInt(idCliente), Me.PayloadFromFile_CuerpoHTMLNota, txtTelefono.Text)
+                Dim frmEnviomail As New EnvioMensajes.frmMensaje(conexionBD, disco, proc, redimensionador, idioma, CInt(idCliente), Me.PayloadFromFile_CuerpoHTMLNota, txtTelefono.Text)
                 Dim respuestaemail As DialogResult = frmEnviomail.ShowDialog()
                 frmEnviomail.Dispose()
                 oConexion.Update_BD_Local(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9707), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9792), "", False, A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9777) & idReserva, False, "", "", "", -1)

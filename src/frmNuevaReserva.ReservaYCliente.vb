@@ -321,11 +321,11 @@ Partial Public Class frmNuevaReserva
     Private Sub txtCorreo_GotFocus(sender As Object, e As EventArgs) Handles txtCorreo.GotFocus
         ' Records the box that last took focus.
         txtControl = CType(sender, TextBox)
-        txtCorreo.BackColor = jCEN.ObtenerColor_Foco
+        txtCorreo.BackColor = coloreador.ObtenerColor_Foco
     End Sub
 
     Private Sub txtCorreo_LostFocus(sender As Object, e As EventArgs) Handles txtCorreo.LostFocus
-        txtCorreo.BackColor = jCEN.ObtenercolorTextBox
+        txtCorreo.BackColor = coloreador.ObtenercolorTextBox
     End Sub
 
     ''' <summary>
@@ -353,7 +353,7 @@ Partial Public Class frmNuevaReserva
 
     Private Sub btnBuscar_Click(sender As Object, e As EventArgs) Handles btnBuscar.Click
         ' The search dialog gets the same connection and server details as this form, and its booking.
-        Dim frmBuscar As New frmBuscarCliente(cnEnvioMensajes_BD2017, disco, proc, idioma)
+        Dim frmBuscar As New frmBuscarCliente(conexionBD, disco, proc, idioma)
         frmBuscar.idReserva = codigoReserva
 
         Dim resp As DialogResult = frmBuscar.ShowDialog()
@@ -400,7 +400,7 @@ Partial Public Class frmNuevaReserva
     Private Sub btnPLantilla_Click(sender As Object, e As EventArgs) Handles btnPLantilla.Click
         ' Opens the shared templates form through its Instance accessor, with this form's
         ' connection details.
-        Dim fr_principal = ServicioCorreos.frmPrincipal.Instance(cnEnvioMensajes_BD2017, disco, proc, idioma)
+        Dim fr_principal = ServicioCorreos.frmPrincipal.Instance(conexionBD, disco, proc, idioma)
         fr_principal.Show()
     End Sub
 
