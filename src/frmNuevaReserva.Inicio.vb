@@ -212,11 +212,11 @@ Partial Public Class frmNuevaReserva
     End Sub
 
     Public Function obtenerNombreBD() As String
-        Dim cad As String = ""
+        Dim nombre As String = ""
         ' Keeps the file name up to the first dot, in upper case. For example, "datos.v2.mdb"
         ' gives "DATOS". The connection must be assigned before this is called.
-        cad = Split(Path.GetFileName(conexionBD.DataSource), ".")(0)
-        Return UCase(cad)
+        nombre = Split(Path.GetFileName(conexionBD.DataSource), ".")(0)
+        Return UCase(nombre)
     End Function
 
     'OBTENER DISCO , PROCESADOR
@@ -239,7 +239,7 @@ Partial Public Class frmNuevaReserva
     End Sub
 
     '-----------------------------------------------------
-    Private Sub frmReservas_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
+    Private Sub frmReservas_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
         ' Stores the size before the drag starts, so ResizeEnd has a baseline to scale from.
         anchoform = Me.Width
         altoform = Me.Height

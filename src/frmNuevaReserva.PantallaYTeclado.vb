@@ -171,40 +171,40 @@ Partial Public Class frmNuevaReserva
         EscribirTeclado(tecla)
     End Sub
 
-    Private Sub txtNroComensales_GotFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtNroComensales.GotFocus
+    Private Sub txtNroComensales_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNroComensales.GotFocus
         txtNroComensales.SelectionStart = 0
         txtNroComensales.SelectionLength = txtNroComensales.TextLength
         ' The focused box becomes the keypad target. Boxes without this handler never receive
         ' keypad input.
-        txtControl = CType(tecla, TextBox)
+        txtControl = CType(sender, TextBox)
         txtNroComensales.BackColor = coloreador.ObtenerColor_Foco
     End Sub
 
-    Private Sub txtNroComensales_LostFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtNroComensales.LostFocus
+    Private Sub txtNroComensales_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNroComensales.LostFocus
         txtNroComensales.BackColor = coloreador.ObtenercolorTextBox
     End Sub
 
-    Private Sub txtNombre_GotFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtNombre.GotFocus
+    Private Sub txtNombre_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNombre.GotFocus
         txtNombre.SelectAll()
-        txtControl = CType(tecla, TextBox)
+        txtControl = CType(sender, TextBox)
         txtNombre.BackColor = coloreador.ObtenerColor_Foco
     End Sub
 
-    Private Sub txtNombre_LostFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtNombre.LostFocus
+    Private Sub txtNombre_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNombre.LostFocus
         txtNombre.BackColor = coloreador.ObtenercolorTextBox
     End Sub
 
-    Private Sub txtTelefono_GotFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtTelefono.GotFocus
+    Private Sub txtTelefono_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTelefono.GotFocus
         txtTelefono.SelectAll()
-        txtControl = CType(tecla, TextBox)
+        txtControl = CType(sender, TextBox)
         txtTelefono.BackColor = coloreador.ObtenerColor_Foco
     End Sub
 
-    Private Sub txtTelefono_LostFocus(ByVal tecla As Object, ByVal e As System.EventArgs) Handles txtTelefono.LostFocus
+    Private Sub txtTelefono_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTelefono.LostFocus
         txtTelefono.BackColor = coloreador.ObtenercolorTextBox
     End Sub
 
-    Private Sub btnAceptar_Click(ByVal tecla As Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
+    Private Sub btnAceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
         ' Only emptiness is checked, so party size and phone are not validated as numbers. E-mail
         ' is optional.
         If txtNroComensales.Text.Length > 0 And txtNombre.Text.Length > 0 And txtTelefono.Text.Length > 0 Then
@@ -229,7 +229,7 @@ Partial Public Class frmNuevaReserva
             ' read _NombreLocal, _TelefonoLocal and _IBAN.
             If _chkCorreos = True And txtCorreo.Text.Length > 0 Then
                 DatosLocal()
-                Dim enviarUnCorreo As New ServicioCorreos.EnviarCorreo(oConexion, _plantillaSMSSinCorreo, _NombreLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9606) & fecha.ToShortDateString, Me.email, txtCorreo.Text, Nothing, A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9651), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9692))
+                Dim enviarUnCorreo As New ServicioCorreos.EnviarCorreo(oConexion, _plantillaSMSSinCorreo, _NombreLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9606) & fecha.ToShortDateString, Me.TextoCorreo, txtCorreo.Text, Nothing, A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9651), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9692))
                 _EstadoCorreo = enviarUnCorreo.EnviarSendGrid()
                 ' This update runs whatever EnviarSendGrid returned.
                 oConexion.Update_BD_Local(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9707), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9724), "", False, A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9777) & idReserva, False, "", "", "", -1)
@@ -239,9 +239,9 @@ Partial Public Class frmNuevaReserva
             ' update below runs whatever the dialog returns.
             If _chkSMS = True Then
                 DatosLocal()
-                Dim frmEnviomail As New EnvioMensajes.frmMensaje(conexionBD, disco, proc, redimensionador, idioma, CInt(idCliente), Me.PayloadFromFile_CuerpoHTMLNota, txtTelefono.Text)
-                Dim respuestaemail As DialogResult = frmEnviomail.ShowDialog()
-                frmEnviomail.Dispose()
+                Dim frmEnvioMensaje As New EnvioMensajes.frmMensaje(conexionBD, disco, proc, redimensionador, idioma, CInt(idCliente), Me.TextoMensaje, txtTelefono.Text)
+                Dim respuestaemail As DialogResult = frmEnvioMensaje.ShowDialog()
+                frmEnvioMensaje.Dispose()
                 oConexion.Update_BD_Local(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9707), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9792), "", False, A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9777) & idReserva, False, "", "", "", -1)
             End If
             ' The form closes with OK only after every step has run. When validation fails, the
@@ -254,31 +254,31 @@ Partial Public Class frmNuevaReserva
         End If
     End Sub
 
-    Private Function PayloadFromFile_CuerpoHTMLNota() As String
+    Private Function TextoMensaje() As String
 
-        Dim str As String = ""
+        Dim texto As String = ""
 
         ' This is a plain-text body with its fields joined in a fixed order. It expects DatosLocal
         ' to have filled the venue fields.
-        str = _NombreLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9829) & txtNombre.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9834) & fecha.ToShortDateString() & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9889) & txtHoraReserva.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9904) & _TelefonoLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9949) & _IBAN
+        texto = _NombreLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9829) & txtNombre.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9834) & fecha.ToShortDateString() & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9889) & txtHoraReserva.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9904) & _TelefonoLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9949) & _IBAN
 
-        Return str
+        Return texto
 
     End Function
 
-    Private Function email() As String
+    Private Function TextoCorreo() As String
         ' The header and footer are reloaded on every call. The templated layout is used only when
         ' both are non-empty. Otherwise a built-in layout that also carries _NombreLocal is used.
         ObtenerEncabezadoYPieCorreos()
-        Dim str As String = ""
+        Dim texto As String = ""
 
         If _pie.Length > 0 And _cabecera.Length > 0 Then
-            str = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9962) & _TelefonoLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10019) & _IBAN & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10110) & txtNombre.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10217) & fecha.ToShortDateString & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10316) & txtHoraReserva.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10365) & txtNroComensales.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10412)
-            str = _cabecera & str & _pie
+            texto = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9962) & _TelefonoLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10019) & _IBAN & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10110) & txtNombre.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10217) & fecha.ToShortDateString & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10316) & txtHoraReserva.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10365) & txtNroComensales.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10412)
+            texto = _cabecera & texto & _pie
         Else
-            str = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10521) & _NombreLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10568) & _TelefonoLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10019) & _IBAN & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10649) & txtNombre.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10756) & fecha.ToShortDateString & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10316) & txtHoraReserva.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10365) & txtNroComensales.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10845)
+            texto = A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10521) & _NombreLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10568) & _TelefonoLocal & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10019) & _IBAN & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10649) & txtNombre.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10756) & fecha.ToShortDateString & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10316) & txtHoraReserva.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10365) & txtNroComensales.Text & A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(10845)
         End If
-        Return str
+        Return texto
     End Function
 
 #Region "cabecera y pie del correo "

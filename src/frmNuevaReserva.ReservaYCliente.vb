@@ -400,8 +400,8 @@ Partial Public Class frmNuevaReserva
     Private Sub btnPLantilla_Click(sender As Object, e As EventArgs) Handles btnPLantilla.Click
         ' Opens the shared templates form through its Instance accessor, with this form's
         ' connection details.
-        Dim fr_principal = ServicioCorreos.frmPrincipal.Instance(conexionBD, disco, proc, idioma)
-        fr_principal.Show()
+        Dim frmPlantillas = ServicioCorreos.frmPrincipal.Instance(conexionBD, disco, proc, idioma)
+        frmPlantillas.Show()
     End Sub
 
     Private Sub TmrConfirmacion_Tick(sender As Object, e As EventArgs) Handles TmrConfirmacion.Tick
