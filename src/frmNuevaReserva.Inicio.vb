@@ -205,7 +205,7 @@ Partial Public Class frmNuevaReserva
                     End Try
                 End If
             Catch Ex As Exception
-                Dim aviso As DialogResult = MessageBox.Show("Error, no se ha podido abrir la base de datos: " + Ex.Message)
+                MessageBox.Show("Error, no se ha podido abrir la base de datos: " + Ex.Message)
             End Try
         Else
         End If

@@ -87,8 +87,7 @@ Partial Public Class frmNuevaReserva
             ' either way.
             idCliente = IIf(IsDBNull(rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9568))), 0, rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9568)))
             _idreserva = IIf(IsDBNull(rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9591))), 0, rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9591)))
-            Dim Correo As String = IIf(IsDBNull(rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(6786))), "", rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(6786)))
-            txtCorreo.Text = Correo
+            txtCorreo.Text = IIf(IsDBNull(rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(6786))), "", rs(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(6786)))
         End If
         rs.Close()
     End Sub
@@ -219,8 +218,7 @@ Partial Public Class frmNuevaReserva
             ' A customer is registered only when the e-mail is not already stored. This runs after
             ' the reservation has been saved.
             If txtCorreo.Text.Length > 0 Then
-                Dim existeCorreo As Boolean = Me.ExisteCorreo(txtCorreo.Text)
-                If existeCorreo = False Then
+                If Me.ExisteCorreo(txtCorreo.Text) = False Then
                     GuardarCliente()
                 End If
             End If
@@ -240,7 +238,7 @@ Partial Public Class frmNuevaReserva
             If _chkSMS = True Then
                 DatosLocal()
                 Dim frmEnvioMensaje As New EnvioMensajes.frmMensaje(conexionBD, disco, proc, redimensionador, idioma, CInt(idCliente), Me.TextoMensaje, txtTelefono.Text)
-                Dim respuestaemail As DialogResult = frmEnvioMensaje.ShowDialog()
+                frmEnvioMensaje.ShowDialog()
                 frmEnvioMensaje.Dispose()
                 oConexion.Update_BD_Local(A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9707), A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9792), "", False, A.c8bc10cb5d25b7161c1a6f181b2f5607a.c2116125bdef47f9f4bdc5304693b00c1(9777) & idReserva, False, "", "", "", -1)
             End If

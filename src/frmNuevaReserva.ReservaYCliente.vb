@@ -141,7 +141,7 @@ Partial Public Class frmNuevaReserva
 
             Dim WhereUpdate As String = "CODIGO=" & CStr(idCliente)
 
-            Dim afectados As Integer = oConexion.Update_BD_Local("CLIENTES", cadUpdate, "", False, WhereUpdate, False, "", "", "", -1)
+            oConexion.Update_BD_Local("CLIENTES", cadUpdate, "", False, WhereUpdate, False, "", "", "", -1)
         End If
         Return Encontrado
     End Function
