@@ -160,7 +160,7 @@ Partial Public Class frmNuevaReserva
 
     ''' <summary>
     ''' Every keypad button goes through the public overload, so the keys always type into the box
-    ''' held in _Teclado.
+    ''' held in txtControl.
     ''' </summary>
     Private Sub EscribirTeclado(ByVal tecla As Object, ByVal e As System.EventArgs) Handles Button23.Click, bt_8.Click, Button24.Click, bt_9.Click, Button25.Click, bt_6.Click, Button26.Click, bt_5.Click, Button27.Click, bt_4.Click, Button28.Click, bt_1.Click, Button29.Click, _
             bt_2.Click, Button30.Click, bt_3.Click, Button31.Click, bt_7.Click, Button32.Click, bt_0.Click, Button33.Click, bt_ce.Click, _

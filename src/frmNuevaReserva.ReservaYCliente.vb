@@ -65,7 +65,7 @@ Partial Public Class frmNuevaReserva
     End Sub
 
     ''' <summary>
-    ''' idr holds the key of the booking being edited. Only the row with CODIGO=idr is updated.
+    ''' codigoReserva is the key of the booking being edited; only the row with that CODIGO is updated.
     ''' </summary>
     Public Sub ModificarReserva()
         Dim cadena As String = ""
@@ -267,7 +267,7 @@ Partial Public Class frmNuevaReserva
     End Sub
 
     ''' <summary>
-    ''' All on-screen keyboard keys share this handler. The key that was clicked is passed on as
+    ''' The small-letter keyboard's keys share this handler. The key that was clicked is passed on as
     ''' sender.
     ''' </summary>
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click,

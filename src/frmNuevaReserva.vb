@@ -5,10 +5,6 @@ Imports UtilidadesNet
 Partial Public Class frmNuevaReserva
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Shared, so there is one slot for the whole type: every instance of frmNuevaReserva reads and
-    ''' writes this same reference.
-    ''' </summary>
     Private Shared _instance As frmNuevaReserva
 
     Private _conn As OleDbConnection
@@ -29,10 +25,6 @@ Partial Public Class frmNuevaReserva
 
     Private iIdiomas As IdiomasNet
 
-    ''' <summary>
-    ''' Dim at class level is Private in Visual Basic, the same access as the fields above. Color is
-    ''' a structure, so both fields hold Color.Empty until they are assigned.
-    ''' </summary>
     Dim ColorHora As Color
     Dim ColorMedia As Color
 
@@ -47,9 +39,6 @@ Partial Public Class frmNuevaReserva
     Public codSalon As String
     Public numMesa As String
 
-    ''' <summary>
-    ''' Long is 64-bit, so values up to 9,223,372,036,854,775,807 fit. It is 0 until assigned.
-    ''' </summary>
     Private _IdPersonal As Long
 
     'Required by the Windows Form Designer
@@ -97,10 +86,6 @@ Partial Public Class frmNuevaReserva
     Private miConexion As ConexionNet
     Private txtActivo As TextBox
     Private misComprobaciones As ComprobacionesNet
-    ''' <summary>
-    ''' Booleans start as False and Strings start as Nothing. Code that reads these fields before
-    ''' assigning them gets those defaults.
-    ''' </summary>
     Private _cargando As Boolean
     Private _clienteEncontrado As Boolean
     Private _codigoCliente As String
@@ -113,9 +98,6 @@ Partial Public Class frmNuevaReserva
     Private puertoCorreo As String
     Private remitenteCorreo As String
     Private destinatarioCorreo As String
-    ''' <summary>
-    ''' These Long ids all start at 0 until assigned.
-    ''' </summary>
     Private idCliente As Long
     Private mensajeTexto As String
     Private telefonoMensaje As String
