@@ -180,7 +180,7 @@ Partial Public Class frmBuscarCliente
         codigoInsertado = conexion.GrabacionBD("Insert into cliente (codigo_cliente) values(0)")
 
         nuevoCliente = New Clientes.frmPrincipal(
-            cnSup,
+            cnDatos,
             disco,
             procesador,
             idiomaFormulario
@@ -345,7 +345,7 @@ Partial Public Class frmBuscarCliente
 
     Private Sub frmBuscarCliente_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Every query here goes through conexion, built on the caller's connection.
-        conexion = New ConexionNet(cnSup)
+        conexion = New ConexionNet(cnDatos)
         ' This also makes txtTelefono the first target of the on-screen keyboard once the form shows.
         Me.ActiveControl = Me.txtTelefono
     End Sub
@@ -362,7 +362,7 @@ Partial Public Class frmBuscarCliente
             rtnGrabacion = conexion.GrabacionBD("Update Reservas set codigo_cliente = ? Where Codigo = ?", intCodigoCliente, idReserva)
 
             nuevoCliente = New Clientes.frmPrincipal(
-                cnSup,
+                cnDatos,
                 disco,
                 procesador,
                 idiomaFormulario
