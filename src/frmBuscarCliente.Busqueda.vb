@@ -31,7 +31,7 @@ Partial Public Class frmBuscarCliente
 
     Dim cncBaseDatos As OleDbConnection
 
-    Dim rtnTextBox As ColorearNet
+    Dim coloresCajas As ColorearNet
     Dim rutaGeneral As String
     Dim TipoBaseDatos As String
     Dim tipoConexionBD As String
@@ -49,7 +49,7 @@ Partial Public Class frmBuscarCliente
     End Property
     Private txtBox As TextBox
     Dim conexion As ConexionNet
-    Dim rtnComprobaciones As ComprobacionesNet
+    Dim comprobaciones As ComprobacionesNet
     Dim valorIntro As Long
     Dim intCodigoCliente As Long
 
