@@ -126,12 +126,12 @@ Partial Public Class frmBuscarCliente
 
         If OpenFileDlg.ShowDialog() = DialogResult.OK Then
             Try
-                Dim strImagePath As String = OpenFileDlg.FileName
+                Dim rutaBaseDatos As String = OpenFileDlg.FileName
 
-                If (strImagePath.Length > 0) Then
+                If (rutaBaseDatos.Length > 0) Then
                     Dim con As String
 
-                    con = "Provider=Microsoft.Jet.OLEDB.4.0;data source=" & strImagePath
+                    con = "Provider=Microsoft.Jet.OLEDB.4.0;data source=" & rutaBaseDatos
                     ' Only cnDatos is replaced; obj_ConDatos, NombreBD and the colour and resize
                     ' helpers keep the earlier connection.
                     cnDatos = New OleDbConnection(con)
