@@ -116,7 +116,7 @@ Partial Public Class frmBuscarCliente
         End If
     End Sub
 
-    Private Sub Button18_Click(sender As Object, e As EventArgs) Handles Button18.Click, Button19.Click, Button2.Click, Button20.Click, Button21.Click, Button22.Click, Button34.Click, Button35.Click, Button36.Click, Button5.Click, Button30.Click, bt_3.Click, Button31.Click, bt_7.Click, bt_2.Click, Button23.Click, bt_8.Click, Button24.Click, bt_9.Click, Button25.Click, bt_6.Click, Button26.Click, bt_5.Click, Button27.Click, bt_4.Click, Button28.Click, bt_1.Click, Button29.Click, Button32.Click, bt_0.Click, Button33.Click, bt_ce.Click, Button12.Click, Button11.Click, Button13.Click, Button10.Click, Button14.Click, Button9.Click, Button15.Click, Button8.Click, Button16.Click, Button7.Click, Button17.Click, Button6.Click
+    Private Sub Teclado_Click(sender As Object, e As EventArgs) Handles Button18.Click, Button19.Click, Button2.Click, Button20.Click, Button21.Click, Button22.Click, Button34.Click, Button35.Click, Button36.Click, Button5.Click, Button30.Click, bt_3.Click, Button31.Click, bt_7.Click, bt_2.Click, Button23.Click, bt_8.Click, Button24.Click, bt_9.Click, Button25.Click, bt_6.Click, Button26.Click, bt_5.Click, Button27.Click, bt_4.Click, Button28.Click, bt_1.Click, Button29.Click, Button32.Click, bt_0.Click, Button33.Click, bt_ce.Click, Button12.Click, Button11.Click, Button13.Click, Button10.Click, Button14.Click, Button9.Click, Button15.Click, Button8.Click, Button16.Click, Button7.Click, Button17.Click, Button6.Click
         Call EscribirTeclado(sender)
     End Sub
 
@@ -329,14 +329,14 @@ Partial Public Class frmBuscarCliente
     End Sub
 
 
-    Private Sub txtFecha_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTelefono.GotFocus, txtDni.GotFocus, txtNombre.GotFocus, txtApellidos.GotFocus, txtDir.GotFocus, txtCPostal.GotFocus, txtEmail.GotFocus
+    Private Sub txtFiltro_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTelefono.GotFocus, txtDni.GotFocus, txtNombre.GotFocus, txtApellidos.GotFocus, txtDir.GotFocus, txtCPostal.GotFocus, txtEmail.GotFocus
         ' txtBox is set only here and is never cleared on LostFocus, so an on-screen key types
         ' into the last of these seven boxes that had focus, even after focus has moved to the key
         ' itself.
         txtBox = sender
         txtBox.BackColor = Colores.ObtenerColor_Foco
     End Sub
-    Private Sub txtFecha_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTelefono.LostFocus, txtDni.LostFocus, txtNombre.LostFocus, txtApellidos.LostFocus, txtDir.LostFocus, txtCPostal.LostFocus, txtEmail.LostFocus
+    Private Sub txtFiltro_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTelefono.LostFocus, txtDni.LostFocus, txtNombre.LostFocus, txtApellidos.LostFocus, txtDir.LostFocus, txtCPostal.LostFocus, txtEmail.LostFocus
         Dim texto As TextBox
         texto = sender
 
@@ -351,7 +351,7 @@ Partial Public Class frmBuscarCliente
     End Sub
 
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles btnModificar.Click
+    Private Sub btnModificar_Click(sender As Object, e As EventArgs) Handles btnModificar.Click
         Dim rtnGrabacion As Integer
         Dim rtnDialogo As DialogResult
         Dim nuevoCliente As Clientes.frmPrincipal
