@@ -198,7 +198,6 @@ Partial Public Class frmBuscarCliente
     Sub ObtenerDatosBusquedaClientes()
         Dim sqlSentencia As String
         Dim lectorSql As DataTableReader
-        Dim rtnGrabacion As Integer
 
         ' -1 means nothing was picked, and the dialog then stays open.
         ValorSeleccionado = -1
@@ -213,7 +212,7 @@ Partial Public Class frmBuscarCliente
         End If
         lectorSql.Close()
 
-        rtnGrabacion = conexion.GrabacionBD("Insert into Casa_Rural (Codigo_Clientes) values (?)", ValorSeleccionado)
+        conexion.GrabacionBD("Insert into Casa_Rural (Codigo_Clientes) values (?)", ValorSeleccionado)
 
         ' Only a positive code closes the dialog with OK.
         If ValorSeleccionado > 0 Then
@@ -226,7 +225,6 @@ Partial Public Class frmBuscarCliente
     Sub ObtenerDatosBusquedaClientesModificacion()
         Dim sqlSentencia As String
         Dim lectorSql As DataTableReader
-        Dim rtnGrabacion As Integer
 
         ValorSeleccionado = -1
 
@@ -239,7 +237,7 @@ Partial Public Class frmBuscarCliente
         End If
         lectorSql.Close()
 
-        rtnGrabacion = conexion.GrabacionBD("Update Reservas set codigo_cliente = ? Where Codigo = ?", ValorSeleccionado, idReserva)
+        conexion.GrabacionBD("Update Reservas set codigo_cliente = ? Where Codigo = ?", ValorSeleccionado, idReserva)
 
         If ValorSeleccionado > 0 Then
             Valor = ValorSeleccionado
@@ -352,14 +350,12 @@ Partial Public Class frmBuscarCliente
 
 
     Private Sub btnModificar_Click(sender As Object, e As EventArgs) Handles btnModificar.Click
-        Dim rtnGrabacion As Integer
-        Dim rtnDialogo As DialogResult
         Dim nuevoCliente As Clientes.frmPrincipal
 
         ' intCodigoCliente stays 0 until a grid row is clicked, so this does nothing before that.
         If intCodigoCliente > 0 Then
 
-            rtnGrabacion = conexion.GrabacionBD("Update Reservas set codigo_cliente = ? Where Codigo = ?", intCodigoCliente, idReserva)
+            conexion.GrabacionBD("Update Reservas set codigo_cliente = ? Where Codigo = ?", intCodigoCliente, idReserva)
 
             nuevoCliente = New Clientes.frmPrincipal(
                 cnDatos,
@@ -368,7 +364,7 @@ Partial Public Class frmBuscarCliente
                 idiomaFormulario
                 )
 
-            rtnDialogo = nuevoCliente.ShowDialog()
+            nuevoCliente.ShowDialog()
 
             ObtenerDatosBusquedaClientesModificacion()
 
