@@ -151,7 +151,7 @@ Partial Public Class frmBuscarCliente
 
     End Sub
     Public Function obtenerNombreBD() As String
-        Dim NombreBD As String = ""
+        Dim NombreBD As String
         ' Keeps the text before the first dot, e.g. "C:\Empresa\Datos\empresa.mdb" gives "EMPRESA"
         ' and "a.b.mdb" gives "A".
         NombreBD = Split(Path.GetFileName(cnDatos.DataSource), ".")(0)
