@@ -69,10 +69,6 @@ Partial Public Class frmBuscarCliente
         Else
 
             If Not txtBox Is Nothing Then
-                'ASC va en mayúscula y strKeyAscii en minúscula
-                'porque VB usa Asc como Residente y
-                'strKeyAscii como una sub-rutina
-
                 'si el texto esta selecionado todo, borramos todo para volver a escribir
                 If txtBox.SelectionLength = txtBox.Text.Length Then
                     txtBox.Text = ""
