@@ -40,8 +40,8 @@ Partial Public Class frmBuscarEmail
     Friend WithEvents Button76 As System.Windows.Forms.Button
     Friend WithEvents Button77 As System.Windows.Forms.Button
 
-    Private cnn As UtilidadesNet.ConexionNet
-    Private con_1 As System.Data.OleDb.OleDbConnection
+    Private obj_ConDatos As UtilidadesNet.ConexionNet
+    Private cnDatos As System.Data.OleDb.OleDbConnection
     Private empresa As String
     Private remitente As String
     Private codigoCliente As Long
@@ -52,8 +52,8 @@ Partial Public Class frmBuscarEmail
     Private Colores As UtilidadesNet.ColorearNet
 
     Public Sub New(conexion As System.Data.OleDb.OleDbConnection, disco As String, proc As String, idioma As String)
-        con_1 = conexion
-        Colores = New UtilidadesNet.ColorearNet(con_1, disco, proc, System.Reflection.Assembly.GetExecutingAssembly().GetName().Name & "." & Me.GetType().ToString())
+        cnDatos = conexion
+        Colores = New UtilidadesNet.ColorearNet(cnDatos, disco, proc, System.Reflection.Assembly.GetExecutingAssembly().GetName().Name & "." & Me.GetType().ToString())
         InitializeComponent()
     End Sub
 
@@ -88,7 +88,7 @@ Partial Public Class frmBuscarEmail
 
     Private Sub FrmCorreoOferta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The connection must exist before pantallaPrincipal runs its query.
-        cnn = New UtilidadesNet.ConexionNet(con_1)
+        obj_ConDatos = New UtilidadesNet.ConexionNet(cnDatos)
         pantallaPrincipal()
         Me.txtCorreo.Focus()
     End Sub
@@ -102,7 +102,7 @@ Partial Public Class frmBuscarEmail
         Dim correo As String = ""
         ' The [IdEmp] placeholder in the stored query is replaced by the current company code.
         Dim sql As String = Replace(My.Resources.ConsultasInsert.EmailEmpresa, "[IdEmp]", CStr(gEmpresa))
-        dr = cnn.ConsultaBD_DataTableReader(sql)
+        dr = obj_ConDatos.ConsultaBD_DataTableReader(sql)
         If dr.Read Then
             ' A NULL column gives an empty string, so RemitenteCorreo is "" when the company has
             ' no address or no row is found.
@@ -217,7 +217,7 @@ Button74.Click, Button75.Click, Button76.Click, Button77.Click
                 If Not comprobacionEmail(Me.txtCorreo.Text) Then
                     ' Single quotes are doubled so an apostrophe in the address stays inside the
                     ' SQL string literal.
-                    n = cnn.GrabacionBD("insert correo(mail_direccion) values ('" & Replace(Me.txtCorreo.Text, "'", "''") & "')")
+                    n = obj_ConDatos.GrabacionBD("insert correo(mail_direccion) values ('" & Replace(Me.txtCorreo.Text, "'", "''") & "')")
 
                 End If
                 Me.DialogResult = DialogResult.OK
@@ -248,7 +248,7 @@ Button74.Click, Button75.Click, Button76.Click, Button77.Click
     ''' Lists the clients whose e-mail holds the typed text.
     ''' </summary>
     Private Sub picCorreo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picCorreo.Click
-        grid_Clientes.DataSource = cnn.ConsultaBD_DataTable("SELECT * FROM cliente WHERE instr(1, E_mail, ?) > 0", txtCorreo.Text)
+        grid_Clientes.DataSource = obj_ConDatos.ConsultaBD_DataTable("SELECT * FROM cliente WHERE instr(1, E_mail, ?) > 0", txtCorreo.Text)
     End Sub
 
     Private Sub grid_Clientes_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles grid_Clientes.CellClick
@@ -265,7 +265,7 @@ Button74.Click, Button75.Click, Button76.Click, Button77.Click
         ' Quotes are doubled the same way as in the insert, so the lookup compares against the
         ' same text.
         Dim sql As String = "select mail_direccion from correo where mail_direccion='" & Replace(correo, "'", "''") & "'"
-        dr = cnn.ConsultaBD_DataTableReader(sql)
+        dr = obj_ConDatos.ConsultaBD_DataTableReader(sql)
         If dr.Read Then
             comprobacionEmail = True
         End If
