@@ -86,7 +86,7 @@ Partial Public Class frmBuscarEmail
         End Get
     End Property
 
-    Private Sub FrmCorreoOferta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmBuscarEmail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The connection must exist before pantallaPrincipal runs its query.
         obj_ConDatos = New UtilidadesNet.ConexionNet(cnDatos)
         pantallaPrincipal()
@@ -177,7 +177,7 @@ Partial Public Class frmBuscarEmail
     ''' Every on-screen key shares this handler. The sender must be a Button, because
     ''' EscribirTeclado casts it directly.
     ''' </summary>
-    Private Sub Button76_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button23.Click, _
+    Private Sub Teclado_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button23.Click, _
 bt_8.Click, Button24.Click, bt_9.Click, Button25.Click, bt_6.Click, Button26.Click, bt_5.Click, _
 Button27.Click, bt_4.Click, Button28.Click, bt_1.Click, Button29.Click, bt_2.Click, Button30.Click, bt_3.Click, _
 Button31.Click, bt_7.Click, Button32.Click, bt_0.Click, Button33.Click, bt_ce.Click, Button12.Click, Button11.Click, _
