@@ -57,7 +57,7 @@ Partial Public Class frmBuscarEmail
         InitializeComponent()
     End Sub
 
-    Private Function comprobarEmail(correo As String) As Boolean
+    Private Function emailValido(correo As String) As Boolean
         Return frmPrincipal.EsEmailValido(correo)
     End Function
 
@@ -211,10 +211,10 @@ Button74.Click, Button75.Click, Button76.Click, Button77.Click
         ' The check uses the untrimmed length. An empty box shows a notice and leaves the dialog
         ' open.
         If txtCorreo.Text.Length > 0 Then
-            If comprobarEmail(Me.txtCorreo.Text) Then
+            If emailValido(Me.txtCorreo.Text) Then
                 ' The address is inserted only if it is not already stored, and the dialog returns
                 ' OK either way.
-                If Not comprobacionEmail(Me.txtCorreo.Text) Then
+                If Not emailGuardado(Me.txtCorreo.Text) Then
                     ' Single quotes are doubled so an apostrophe in the address stays inside the
                     ' SQL string literal.
                     n = obj_ConDatos.GrabacionBD("insert correo(mail_direccion) values ('" & Replace(Me.txtCorreo.Text, "'", "''") & "')")
@@ -259,15 +259,15 @@ Button74.Click, Button75.Click, Button76.Click, Button77.Click
         End If
     End Sub
 
-    Private Function comprobacionEmail(ByVal correo As String) As Boolean
-        comprobacionEmail = False
+    Private Function emailGuardado(ByVal correo As String) As Boolean
+        emailGuardado = False
         Dim dr As DataTableReader
         ' Quotes are doubled the same way as in the insert, so the lookup compares against the
         ' same text.
         Dim sql As String = "select mail_direccion from correo where mail_direccion='" & Replace(correo, "'", "''") & "'"
         dr = obj_ConDatos.ConsultaBD_DataTableReader(sql)
         If dr.Read Then
-            comprobacionEmail = True
+            emailGuardado = True
         End If
         dr.Close()
     End Function
