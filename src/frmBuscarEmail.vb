@@ -207,7 +207,6 @@ Button74.Click, Button75.Click, Button76.Click, Button77.Click
     End Sub
 
     Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
-        Dim n As Integer
         ' The check uses the untrimmed length. An empty box shows a notice and leaves the dialog
         ' open.
         If txtCorreo.Text.Length > 0 Then
@@ -217,14 +216,14 @@ Button74.Click, Button75.Click, Button76.Click, Button77.Click
                 If Not emailGuardado(Me.txtCorreo.Text) Then
                     ' Single quotes are doubled so an apostrophe in the address stays inside the
                     ' SQL string literal.
-                    n = obj_ConDatos.GrabacionBD("insert correo(mail_direccion) values ('" & Replace(Me.txtCorreo.Text, "'", "''") & "')")
+                    obj_ConDatos.GrabacionBD("insert correo(mail_direccion) values ('" & Replace(Me.txtCorreo.Text, "'", "''") & "')")
 
                 End If
                 Me.DialogResult = DialogResult.OK
                 Me.Close()
             End If
         Else
-            Dim respuesta As MsgBoxResult = MsgBox("Tiene que introducir una dirección de correo ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Aviso")
+            MsgBox("Tiene que introducir una dirección de correo ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Aviso")
 
         End If
     End Sub
