@@ -176,7 +176,7 @@ Partial Public Class frmBuscarCliente
         codigoInsertado = conexion.GrabacionBD("Insert into cliente (codigo_cliente) values(0)")
 
         nuevoCliente = New Clientes.frmPrincipal(
-            cnDatos,
+            cnSup,
             disco,
             procesador,
             idiomaFormulario
@@ -339,7 +339,7 @@ Partial Public Class frmBuscarCliente
 
     Private Sub frmBuscarCliente_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Every query here goes through conexion, built on the caller's connection.
-        conexion = New ConexionNet(cnDatos)
+        conexion = New ConexionNet(cnSup)
         ' This also makes txtTelefono the first target of the on-screen keyboard once the form shows.
         Me.ActiveControl = Me.txtTelefono
     End Sub
@@ -354,7 +354,7 @@ Partial Public Class frmBuscarCliente
             conexion.GrabacionBD("Update Reservas set codigo_cliente = ? Where Codigo = ?", intCodigoCliente, idReserva)
 
             nuevoCliente = New Clientes.frmPrincipal(
-                cnDatos,
+                cnSup,
                 disco,
                 procesador,
                 idiomaFormulario

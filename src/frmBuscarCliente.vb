@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class frmBuscarCliente
     Inherits System.Windows.Forms.Form
 
-    Dim cnDatos As OleDbConnection
+    Dim cnSup As OleDbConnection
     Dim cnInformes As OleDbConnection
     Dim [redim] As UtilidadesNet.RedimensionarNet
     Dim Colores As UtilidadesNet.ColorearNet
@@ -18,7 +18,7 @@ Partial Public Class frmBuscarCliente
     Private Shared _Instance As frmBuscarCliente
     'Requerido por el Diseñador de Windows Forms
     Private components As System.ComponentModel.IContainer
-    Dim obj_ConDatos As UtilidadesNet.ConexionNet
+    Dim obj_ConSup As UtilidadesNet.ConexionNet
     Dim obj_Comprobaciones As New UtilidadesNet.ComprobacionesNet
     Dim idCliente As Long = -1
     ' The booking being edited, whose customer Modificar sets; -1 for none.
@@ -44,13 +44,13 @@ Partial Public Class frmBuscarCliente
     ''' receive them.
     ''' </summary>
     Public Sub New(ByVal conexion As OleDbConnection, ByVal disco As String, ByVal proc As String, ByVal idiomaTrad As String)
-        cnDatos = conexion
-        obj_ConDatos = New UtilidadesNet.ConexionNet(cnDatos)
+        cnSup = conexion
+        obj_ConSup = New UtilidadesNet.ConexionNet(cnSup)
 
         Me.disco = disco
         Me.procesador = proc
-        Me.Colores = New UtilidadesNet.ColorearNet(cnDatos, disco, procesador, Reflection.Assembly.GetExecutingAssembly().GetName().Name & ".frmBuscarCliente" & Me.GetType().ToString())
-        Me.[redim] = New UtilidadesNet.RedimensionarNet(cnDatos, disco, procesador)
+        Me.Colores = New UtilidadesNet.ColorearNet(cnSup, disco, procesador, Reflection.Assembly.GetExecutingAssembly().GetName().Name & ".frmBuscarCliente" & Me.GetType().ToString())
+        Me.[redim] = New UtilidadesNet.RedimensionarNet(cnSup, disco, procesador)
         idiomaFormulario = idiomaTrad
         discoProcesador = disco & procesador
         AbroConexionInformes()
@@ -64,20 +64,20 @@ Partial Public Class frmBuscarCliente
     Public Sub New()
         ' Leaves both values empty when table Empresa2 has no rows.
         ObtenerDisco_Procesador(disco, procesador)
-        obj_ConDatos = UtilidadesNet.ConexionNet.AbrirConexion()
-        cnDatos = obj_ConDatos._conexion
-        Me.[redim] = New UtilidadesNet.RedimensionarNet(cnDatos, disco, procesador)
-        Me.Colores = New UtilidadesNet.ColorearNet(cnDatos, disco, procesador, Reflection.Assembly.GetExecutingAssembly().GetName().Name & ".frmBuscarCliente" & Me.GetType().ToString())
+        obj_ConSup = UtilidadesNet.ConexionNet.AbrirConexion()
+        cnSup = obj_ConSup._conexion
+        Me.[redim] = New UtilidadesNet.RedimensionarNet(cnSup, disco, procesador)
+        Me.Colores = New UtilidadesNet.ColorearNet(cnSup, disco, procesador, Reflection.Assembly.GetExecutingAssembly().GetName().Name & ".frmBuscarCliente" & Me.GetType().ToString())
 
         discoProcesador = disco & procesador
         AbroConexionInformes()
 
-        ' Needs cnDatos assigned first, since the name comes from its data source.
+        ' Needs cnSup assigned first, since the name comes from its data source.
         NombreBD = obtenerNombreBD()
 
         ' Falls back to "ESP" when Configuracion has no row or its Idioma is null.
         idiomaFormulario = "ESP"
-        Dim obj_dtr As DataTableReader = obj_ConDatos.ConsultaBD_DataTableReader("SELECT * FROM Configuracion")
+        Dim obj_dtr As DataTableReader = obj_ConSup.ConsultaBD_DataTableReader("SELECT * FROM Configuracion")
         If obj_dtr.Read Then
             idiomaFormulario = IIf(IsDBNull(obj_dtr.Item("Idioma")), "ESP", obj_dtr.Item("Idioma"))
         End If
@@ -104,7 +104,7 @@ Partial Public Class frmBuscarCliente
         ' With "ESP" the designer texts stay as they are and no translator is created.
         If idiomaFormulario <> "ESP" Then
             Me.obj_idiomas = New UtilidadesNet.IdiomasNet
-            Me.obj_idiomas.TraducirFormulario(cnDatos, Me)
+            Me.obj_idiomas.TraducirFormulario(cnSup, Me)
         End If
     End Sub
     Public Sub AbroConexionInformes()
@@ -132,12 +132,12 @@ Partial Public Class frmBuscarCliente
                     Dim con As String
 
                     con = "Provider=Microsoft.Jet.OLEDB.4.0;data source=" & rutaBaseDatos
-                    ' Only cnDatos is replaced; obj_ConDatos, NombreBD and the colour and resize
+                    ' Only cnSup is replaced; obj_ConSup, NombreBD and the colour and resize
                     ' helpers keep the earlier connection.
-                    cnDatos = New OleDbConnection(con)
+                    cnSup = New OleDbConnection(con)
                     ' A failed Open is shown as a file that cannot be read.
                     Try
-                        cnDatos.Open()
+                        cnSup.Open()
                     Catch exc As Exception
                         Throw
                     End Try
@@ -154,7 +154,7 @@ Partial Public Class frmBuscarCliente
         Dim NombreBD As String
         ' Keeps the text before the first dot, e.g. "C:\Empresa\Datos\empresa.mdb" gives "EMPRESA"
         ' and "a.b.mdb" gives "A".
-        NombreBD = Split(Path.GetFileName(cnDatos.DataSource), ".")(0)
+        NombreBD = Split(Path.GetFileName(cnSup.DataSource), ".")(0)
         Return UCase(NombreBD)
     End Function
     Public Sub ObtenerDisco_Procesador(ByRef disco As String, ByRef procesador As String)
