@@ -145,25 +145,25 @@ Partial Public Class frmPrincipal
         Dim hora As String
         Dim turno As String
         Dim salon As Integer
-        Dim fila As Integer
-        Dim columna As Integer
+        Dim filaOculta As Integer
+        Dim columnaOculta As Integer
         Dim numreserva As String
 
 
         ' A room with no tables has no cell to touch.
         If gridDetalles.CurrentCell Is Nothing Then Exit Sub
-        fila = gridDetalles.CurrentCell.RowIndex
-        columna = gridDetalles.CurrentCell.ColumnIndex
-        hora = gridDetalles.Rows(fila).HeaderCell.Tag
-        turno = gridDetalles.Columns(columna).HeaderText
-        salon = gridDetalles.Columns(columna).Name
+        filaOculta = gridDetalles.CurrentCell.RowIndex
+        columnaOculta = gridDetalles.CurrentCell.ColumnIndex
+        hora = gridDetalles.Rows(filaOculta).HeaderCell.Tag
+        turno = gridDetalles.Columns(columnaOculta).HeaderText
+        salon = gridDetalles.Columns(columnaOculta).Name
         ' Rows whose header cell has no hour in its Tag do not react to clicks.
         If hora <> "" Then
 
             If gridDetalles.SelectedCells.Count > 0 Then
                 ' A cell with no Tag is a free slot and opens the new-booking form. Otherwise the
                 ' Tag holds the booking number shown in the lupa panel.
-                If gridDetalles.Rows(fila).Cells(columna).Tag Is Nothing Then
+                If gridDetalles.Rows(filaOculta).Cells(columnaOculta).Tag Is Nothing Then
                     ' Future dates skip the time check. For today or past dates, the message only
                     ' informs the user; the booking form opens either way.
                     If _fecha_Selecionada > Date.Now Then
@@ -183,8 +183,8 @@ Partial Public Class frmPrincipal
                         CargarReservas()
                     End If
                 Else
-                    _reserva_MostrandoLupa = gridDetalles.Rows(fila).Cells(columna).Tag
-                    CargarDatosEnLupa(gridDetalles.Rows(fila).Cells(columna).Tag)
+                    _reserva_MostrandoLupa = gridDetalles.Rows(filaOculta).Cells(columnaOculta).Tag
+                    CargarDatosEnLupa(gridDetalles.Rows(filaOculta).Cells(columnaOculta).Tag)
                     MostrarLupaReserva()
 
                 End If
@@ -297,13 +297,13 @@ Partial Public Class frmPrincipal
 
     Private Sub btnBorrarReserva_Click(sender As Object, e As EventArgs) Handles btnBorrarReserva.Click
 
-        Dim fila As Integer
-        Dim columna As Integer
+        Dim filaOculta As Integer
+        Dim columnaOculta As Integer
         Dim numreserva As String
         Dim Salon As String
-        fila = gridDetalles.CurrentCell.RowIndex
-        columna = gridDetalles.CurrentCell.ColumnIndex
-        numreserva = gridDetalles.Rows(fila).Cells(columna).Tag
+        filaOculta = gridDetalles.CurrentCell.RowIndex
+        columnaOculta = gridDetalles.CurrentCell.ColumnIndex
+        numreserva = gridDetalles.Rows(filaOculta).Cells(columnaOculta).Tag
         Salon = _salon
 
         Dim resultadoBorrado As MsgBoxResult = MsgBox(MensajesResx.Texto14820 &
@@ -312,7 +312,7 @@ Partial Public Class frmPrincipal
         If resultadoBorrado = MsgBoxResult.Yes Then
             ' The row is deleted in the database before any animation starts. The grid still shows
             ' the booking until CargarReservas runs once the panel has reached the bin (tmrEsperaBorrar).
-            borrarReserva(gridDetalles.Rows(fila).Cells(columna).Tag.ToString)
+            borrarReserva(gridDetalles.Rows(filaOculta).Cells(columnaOculta).Tag.ToString)
             fr_borrando.Size = _tamañoPanelBorrado
             fr_borrando.BringToFront()
             lbl_TelefonoBorrar.Text = lbl_telefono.Text
